@@ -1,0 +1,45 @@
+Option Strict Off
+Option Explicit On
+
+Imports BrivoZa.EnergyCertificates.DataAccess
+Public Class AboutForm
+
+  Private Sub publicfrmAbout_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+
+    Me.lblVersion.Text = "Version: " & My.Application.Info.Version.ToString(2)
+    ' With Option Strict Off the revision is tested as a Boolean, so revision 0 adds nothing.
+    If My.Application.Info.Version.Revision Then
+      lblVersion.Text &= " Revision " & My.Application.Info.Version.Revision
+    End If
+
+    ' An empty user keeps the designer's "N/A".
+    If Not String.IsNullOrEmpty(CurrentLicense.User) Then
+      lblLicensedTo.Text = CurrentLicense.User
+    End If
+
+    ' A limit of zero or less means unlimited, except trial licences show N/A.
+    If CurrentLicense.SiteLimit > 0 Then
+      lblAllowedCertificates.Text = CurrentLicense.SiteLimit.ToString("F0")
+    Else
+      If CurrentLicense.LicenseType = BusinessObjects.LicenseType.Trial Then
+        lblAllowedCertificates.Text = "N/A"
+      Else
+        lblAllowedCertificates.Text = "Unlimited"
+      End If
+    End If
+
+    Dim db As IDatabase = Access.Database.DefaultDatabase.GetOleDbDatabase
+    
+    lblUsedSites.Text = db.Sites.GetSitesWithCertificatesCount.ToString("F0")
+    
+  End Sub
+
+  Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
+    Me.Close()
+  End Sub
+  
+  Private Sub lnkWeb_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWeb.LinkClicked
+    System.Diagnostics.Process.Start("http://www.vendor.example")
+  End Sub
+
+End Class

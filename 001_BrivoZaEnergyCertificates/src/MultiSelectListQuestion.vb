@@ -1,0 +1,81 @@
+Imports BrivoZa.EnergyCertificates.BusinessObjects.CentralInformationPoint
+Imports BrivoZa.EnergyCertificates.BusinessObjects.AdvisoryReports
+Imports System.Windows.Forms
+Imports System.ComponentModel
+
+''' <summary>
+''' Lets the user pick several answers from a list bound to the question's answers. Each selection
+''' is reported by the answer's Reference.
+''' </summary>
+Public Class MultiSelectListQuestion
+    Inherits UserControl
+    Implements IQuestion
+
+    Private _question As CIPQuestion
+    Public Event SectionSelectionChanged As EventHandler Implements IQuestion.SectionSelectionChanged
+    Public Event QuestionSelectionChanged As EventHandler Implements IQuestion.QuestionSelectionChanged
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+
+    Public Property Question As CIPQuestion Implements IQuestion.Question
+        Get
+            Return _question
+        End Get
+        Set(value As CIPQuestion)
+            _question = value
+            PopulateControl()
+        End Set
+    End Property
+
+    Private Sub PopulateControl()
+        lblQuestion.Text = String.Format("{0}: {1}", _question.Number, _question.Text)
+        lbAnswers.Items.Clear()
+        lbAnswers.DataSource = _question.Answers
+        lbAnswers.DisplayMember = "Text"
+        lbAnswers.ValueMember = "Reference"
+        ' The height fits every item plus 32 pixels. For example, 4 answers at an ItemHeight of 13
+        ' give 4*13+32 = 84.
+        lbAnswers.Height = _question.Answers.Count * lbAnswers.ItemHeight + 32
+        ' Binding can leave the first item selected. -1 makes the list start with nothing chosen.
+        lbAnswers.SelectedIndex = -1
+    End Sub
+
+    Public Function GetAnswers() As QuestionResponse Implements IQuestion.GetAnswers
+        Dim response As New QuestionResponse
+        response.QuestionReference = _question.Reference
+        ' A disabled question returns its reference with no selected answers.
+        If Me.Enabled Then
+            ' The items are CIPAnswer objects because DataSource is the answer list.
+            For Each selectedAnswer As CIPAnswer In lbAnswers.SelectedItems
+                response.SelectedAnswers.Add(selectedAnswer.Reference)
+            Next
+        End If
+        Return response
+    End Function
+
+    ''' <summary>
+    ''' This only adds selections and never clears existing ones. Every response matching this
+    ''' question is applied. Saved references not found in the list are ignored.
+    ''' </summary>
+    Public Sub PopulateSavedAnswers(answers As BindingList(Of QuestionResponse)) Implements IQuestion.PopulateSavedAnswers
+        For a As Integer = 0 To answers.Count - 1
+            Dim response As QuestionResponse = answers(a)
+            If response.QuestionReference = _question.Reference Then
+                For Each ans As String In response.SelectedAnswers
+                    For o As Integer = 0 To lbAnswers.Items.Count - 1
+                        If DirectCast(lbAnswers.Items(o), CIPAnswer).Reference = ans Then
+                            lbAnswers.SetSelected(o, True)
+                            Exit For
+                        End If
+                    Next
+                Next
+            End If
+        Next
+    End Sub
+End Class

@@ -1,0 +1,13 @@
+Namespace BusinessObjects.DECs
+    ''' <summary>
+    ''' Unanswered is 0, so a field never set reads as Unanswered.
+    ''' </summary>
+    Public Enum AirConditioningInspectionState
+        Unanswered
+        YesCompleted
+        YesCommissioned
+        No
+        DontKnow
+        NotRelevant
+    End Enum
+End Namespace

@@ -1,0 +1,40 @@
+Imports PdfSharp.Pdf
+Imports PdfSharp.Drawing
+Imports System.Drawing
+Imports System.Drawing.Printing
+
+Namespace BusinessObjects
+	Public MustInherit Class OutputDocument
+
+	    #Region " Public Methods "
+
+		Public MustOverride Function CreatePrintDocument() As PrintDocument
+		Public MustOverride Sub SavePdf(path As String, isDraft As Boolean)
+
+		#End Region
+
+
+		#Region " Protected Methods "
+
+		Protected Shared Sub ApplyWaterMarkToPage(page As PdfPage)
+			Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
+			Dim font As XFont = New XFont("Arial", 90, XFontStyle.Bold)
+
+			gfx.TranslateTransform(gfx.PageSize.Width / 2, gfx.PageSize.Height / 2)
+			gfx.RotateTransform(-45)
+			gfx.TranslateTransform(-gfx.PageSize.Width / 2, -gfx.PageSize.Height / 2)
+
+			Dim brush As XBrush = CType(CType(New SolidBrush(Color.FromArgb(75, 255, 0, 0)), Brush), XBrush)
+			Dim format As XStringFormat = New XStringFormat()
+			format.Alignment = XStringAlignment.Center
+			format.LineAlignment = XLineAlignment.Center
+
+			gfx.DrawString("DRAFT COPY", font, brush, gfx.PageSize.Width / 2, gfx.PageSize.Height / 2, format)
+			gfx.ResetTransform()
+			gfx.Dispose()
+		End Sub
+
+		#End Region
+
+	End Class
+End Namespace
