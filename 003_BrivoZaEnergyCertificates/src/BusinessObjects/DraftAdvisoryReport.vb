@@ -248,8 +248,7 @@ Public Class DraftAdvisoryReport
         ' Only an owner password is set here, so the file opens without one, while the permissions
         ' below deny copying, editing, annotating and page assembly.
         renderer.PdfDocument.SecuritySettings.OwnerPassword = "OWNER_PASSWORD_PLACEHOLDER"
-        renderer.PdfDocument.SecuritySettings.DocumentSecurityLevel = PdfSharp.Pdf.Security.PdfDocumentSecurityLevel.Encrypted128Bit
-        renderer.PdfDocument.SecuritySettings.PermitAccessibilityExtractContent = False
+        renderer.PdfDocument.SecurityHandler.SetEncryptionToV2With128Bits()
         renderer.PdfDocument.SecuritySettings.PermitExtractContent = False
         renderer.PdfDocument.SecuritySettings.PermitModifyDocument = False
         renderer.PdfDocument.SecuritySettings.PermitAnnotations = False

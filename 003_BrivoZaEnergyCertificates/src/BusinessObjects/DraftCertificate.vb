@@ -115,7 +115,9 @@ Namespace BusinessObjects
             Dim currentGraphic As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
 
             Dim xImage As PdfSharp.Drawing.XImage
-            xImage = PdfSharp.Drawing.XImage.FromGdiPlusImage(_image)
+            Dim imageStream As New IO.MemoryStream
+            _image.Save(imageStream, Imaging.ImageFormat.Png)
+            xImage = PdfSharp.Drawing.XImage.FromStream(imageStream)
 
             currentGraphic.DrawImage(xImage, 0, 0, page.Width, page.Height)
 
@@ -149,8 +151,7 @@ Namespace BusinessObjects
 
             ' No user password is set, so the file opens without one. The settings below only
             ' limit copying, editing, annotating and page assembly.
-            document.SecuritySettings.DocumentSecurityLevel = PdfDocumentSecurityLevel.Encrypted128Bit
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
+            document.SecurityHandler.SetEncryptionToV2With128Bits()
             document.SecuritySettings.PermitExtractContent = False
             document.SecuritySettings.PermitModifyDocument = False
             document.SecuritySettings.PermitAnnotations = False

@@ -270,8 +270,7 @@ Namespace BusinessObjects
 
 			'Apply Password
 			renderer.PdfDocument.SecuritySettings.OwnerPassword = "<PDF_OWNER_PASSWORD>"
-			renderer.PdfDocument.SecuritySettings.DocumentSecurityLevel = PdfSharp.Pdf.Security.PdfDocumentSecurityLevel.Encrypted128Bit
-			renderer.PdfDocument.SecuritySettings.PermitAccessibilityExtractContent = False
+			renderer.PdfDocument.SecurityHandler.SetEncryptionToV2With128Bits()
 			renderer.PdfDocument.SecuritySettings.PermitExtractContent = False
 			renderer.PdfDocument.SecuritySettings.PermitModifyDocument = False
 			renderer.PdfDocument.SecuritySettings.PermitAnnotations = False

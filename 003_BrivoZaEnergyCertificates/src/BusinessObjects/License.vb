@@ -65,7 +65,7 @@ Namespace BusinessObjects
                 Dim decryptionStream As New CryptoStream(fs, rijndaelKey, CryptoStreamMode.Read)
 
                 ' Restore the license object from the license.
-                Dim xs As New Xml.Serialization.XmlSerializer(GetType(License))
+                Dim xs As New System.Xml.Serialization.XmlSerializer(GetType(License))
                 Dim license As License = DirectCast(xs.Deserialize(decryptionStream), License)
 
                 decryptionStream.Close()

@@ -18,19 +18,18 @@ Namespace BusinessObjects
 
 		Protected Shared Sub ApplyWaterMarkToPage(page As PdfPage)
 			Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
-			Dim font As XFont = New XFont("Arial", 90, XFontStyle.Bold)
+			Dim font As XFont = New XFont("Arial", 90, XFontStyleEx.Bold)
 
 			gfx.TranslateTransform(gfx.PageSize.Width / 2, gfx.PageSize.Height / 2)
 			gfx.RotateTransform(-45)
 			gfx.TranslateTransform(-gfx.PageSize.Width / 2, -gfx.PageSize.Height / 2)
 
-			Dim brush As XBrush = CType(CType(New SolidBrush(Color.FromArgb(75, 255, 0, 0)), Brush), XBrush)
+			Dim brush As XBrush = New XSolidBrush(XColor.FromArgb(75, 255, 0, 0))
 			Dim format As XStringFormat = New XStringFormat()
 			format.Alignment = XStringAlignment.Center
 			format.LineAlignment = XLineAlignment.Center
 
 			gfx.DrawString("DRAFT COPY", font, brush, gfx.PageSize.Width / 2, gfx.PageSize.Height / 2, format)
-			gfx.ResetTransform()
 			gfx.Dispose()
 		End Sub
 

@@ -270,7 +270,7 @@ Namespace BusinessObjects.Assessors
                 ' From version 3 on, a reason must be chosen. Earlier versions require the
                 ' free-text disclosures instead, where "N/A" counts as filled in.
                 If _parent.Version >= 3 Then
-                    If _disclosureReason = RelatedDisclosureType.NotSpecified Then
+                    If _disclosureReason = RelatedDisclosureType.NoneMade Then
                         SetError("DisclosureReason", "A related party disclosure must be made.")
                     End If
                 Else

@@ -45,7 +45,7 @@ Namespace BusinessObjects.DECs
         Private _calculations As New CertificateCalculator(Me)
         Private _airConInspection As New AirConditioningInspection(Me)
         Private _produceAssetOnlyCertificate As Boolean
-        Private _language As CertificateLanguage = BusinessObjects.CertificateLanguage.English
+        Private _language As CertificateLanguage = DECs.CertificateLanguage.English
 
         Private _createdReason As CreatedReason
         Private _certificateSource As CertificateSource
@@ -212,7 +212,7 @@ Namespace BusinessObjects.DECs
                 Dim pStartDate As Date
                 ' Financial-year alignment anchors on the heating fuel's start date, and any other
                 ' alignment anchors on its end date.
-                If _assessmentPeriodAlignment = BusinessObjects.PeriodAlignment.FinancialYear Then
+                If _assessmentPeriodAlignment = DECs.PeriodAlignment.StartOfHeatingPeriod Then
                     pStartDate = HeatingFuel.PeriodStart
                 Else
                     ' This is a 365-day span ending on the heating fuel's period end, not a
@@ -233,7 +233,7 @@ Namespace BusinessObjects.DECs
         Public ReadOnly Property AssessmentEndDate() As Date
             Get
                 Dim pEndDate As Date
-                If _assessmentPeriodAlignment = BusinessObjects.PeriodAlignment.FinancialYear Then
+                If _assessmentPeriodAlignment = DECs.PeriodAlignment.StartOfHeatingPeriod Then
                     ' The end is 364 days after the period start, so the span counts 365 days
                     ' inclusive. Both this and the start date need a fuel with IsHeating set,
                     ' because HeatingFuel is Nothing otherwise.

@@ -245,7 +245,7 @@ Public Class FuelData
                 ' Without separate metering, the degree-day dependent fraction is removed from the
                 ' annualised total. For example, 100000 kWh over 365 days with a dependency of 0.2
                 ' gives 80000.
-                If _parent.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.NotMeasured Then
+                If _parent.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.NotSeperatelyMeasured Then
                     'Return the full adjusted value because we cannot seperate the thermal degreedependancy in electricity.
 
                     Return Math.Round(_consumption * (1 - CalculateDegreeDayDependency()) * 365 / days, 2)

@@ -124,7 +124,7 @@ Public Class RenewableEnergySource
             ' Divisors are 0.8 for heating and heat pump and 2.25 for cooling. For example, 10000
             ' kWh of heating at factor 0.2 gives 2500. Unlisted types give 0. The result is not
             ' rounded.
-            If _energyType = RenewableEnergyTypes.Electicity Then
+            If _energyType = RenewableEnergyTypes.Electricity Then
                 ' Typical CO2 intensity of this electricity
                 Dim electricityFuel As CentralInformationPoint.CIPFuel = _parent.CentralInformationPointDAO.LoadFuel("Electricity")
                 Return CorrectedConsumption * electricityFuel.CarbonIntensity
