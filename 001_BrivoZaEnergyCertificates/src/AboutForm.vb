@@ -13,22 +13,22 @@ Public Class AboutForm
     End If
 
     ' An empty user keeps the designer's "N/A".
-    If Not String.IsNullOrEmpty(CurrentLicense.User) Then
-      lblLicensedTo.Text = CurrentLicense.User
+    If Not String.IsNullOrEmpty(Licensing.CurrentLicense.User) Then
+      lblLicensedTo.Text = Licensing.CurrentLicense.User
     End If
 
     ' A limit of zero or less means unlimited, except trial licences show N/A.
-    If CurrentLicense.SiteLimit > 0 Then
-      lblAllowedCertificates.Text = CurrentLicense.SiteLimit.ToString("F0")
+    If Licensing.CurrentLicense.SiteLimit > 0 Then
+      lblAllowedCertificates.Text = Licensing.CurrentLicense.SiteLimit.ToString("F0")
     Else
-      If CurrentLicense.LicenseType = BusinessObjects.LicenseType.Trial Then
+      If Licensing.CurrentLicense.LicenseType = BusinessObjects.LicenseType.Trial Then
         lblAllowedCertificates.Text = "N/A"
       Else
         lblAllowedCertificates.Text = "Unlimited"
       End If
     End If
 
-    Dim db As IDatabase = Access.Database.DefaultDatabase.GetOleDbDatabase
+    Dim db As IDatabase = Database.DefaultDatabase.GetOleDbDatabase
     
     lblUsedSites.Text = db.Sites.GetSitesWithCertificatesCount.ToString("F0")
     

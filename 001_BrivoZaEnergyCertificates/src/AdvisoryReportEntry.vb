@@ -117,7 +117,7 @@ Public Class AdvisoryReportEntry
                 Case CIPQuestionType.RadioButton
                     ck = New RadioButtonQuestion
 
-                Case CIPQuestionType.MultiSelect
+                Case CIPQuestionType.MultiSelectList
                     ck = New MultiSelectListQuestion()
 
                 Case Else

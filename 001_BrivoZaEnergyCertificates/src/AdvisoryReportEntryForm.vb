@@ -121,7 +121,7 @@ Public Class AdvisoryReportEntryForm
         btnNext.Enabled = True
 
         ' A locked report can be viewed but not saved from this form.
-        If _reportRecord.Status = CertificateStatus.Locked Then
+        If _reportRecord.Status = CertificateStatus.Submitted Then
             btnSave.Enabled = False
             Text = Text & " : Locked"
         End If
@@ -216,7 +216,7 @@ Public Class AdvisoryReportEntryForm
     End Sub
 
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        If _reportRecord.Status = CertificateStatus.Locked Then Exit Sub
+        If _reportRecord.Status = CertificateStatus.Submitted Then Exit Sub
         SaveChanges()
     End Sub
 
@@ -250,12 +250,12 @@ Public Class AdvisoryReportEntryForm
 
         ' A locked report keeps its status. Otherwise the status is taken from the icons just
         ' refreshed, and a warning still counts as valid.
-        If _reportRecord.Status <> CertificateStatus.Locked Then
+        If _reportRecord.Status <> CertificateStatus.Submitted Then
             Select Case ReportValidationState
                 Case ValidationState.Success, ValidationState.Warning
-                    _reportRecord.Status = CertificateStatus.Valid
+                    _reportRecord.Status = CertificateStatus.Completed
                 Case ValidationState.Failure
-                    _reportRecord.Status = CertificateStatus.Invalid
+                    _reportRecord.Status = CertificateStatus.InProgress
             End Select
         End If
 
@@ -374,9 +374,9 @@ Public Class AdvisoryReportEntryForm
         Next
         
         ' Add each screen for recommendation selection
-        AddSelectionScreen("Short Payback Recommendations", PaybackGroup.Short)
-        AddSelectionScreen("Medium Payback Recommendations", PaybackGroup.Medium)
-        AddSelectionScreen("Long Payback Recommendations", PaybackGroup.Long)
+        AddSelectionScreen("Short Payback Recommendations", PaybackGroup.ShortTerm)
+        AddSelectionScreen("Medium Payback Recommendations", PaybackGroup.MediumTerm)
+        AddSelectionScreen("Long Payback Recommendations", PaybackGroup.LongTerm)
         Dim otherNavItem As New NavBarItem("Other Recommendations")
         otherNavItem.Enabled = False
         nbgGroup.ItemLinks.Add(otherNavItem)
@@ -457,7 +457,7 @@ Public Class AdvisoryReportEntryForm
         If IsOfflineLocked() Then Exit Sub
 
         ' Ask to save changes of report, unless locked. If locked, all changes are lost.
-        If _reportRecord.RequiresSave(_reportData) And _reportRecord.Status <> CertificateStatus.Locked Then
+        If _reportRecord.RequiresSave(_reportData) And _reportRecord.Status <> CertificateStatus.Submitted Then
             Select Case MessageBox.Show("Do you wish to save changes to this report?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                 Case DialogResult.Yes
                     SaveChanges()
@@ -496,7 +496,7 @@ Public Class AdvisoryReportEntryForm
                 ' Check if this section should be enabled by other screens
                 For Each section In _cipData.Sections
                     For Each question In section.Questions
-                        If question.Type = CIPQuestionType.Checkbox Then
+                        If question.Type = CIPQuestionType.RadioButton Then
                             For Each answer In question.Answers
                                 For Each sectionCode In answer.EnableSectionCodes
                                     If sectionCode = sectionData.Reference Then
@@ -537,7 +537,7 @@ Public Class AdvisoryReportEntryForm
     Public Sub LockReport(reportReferenceNumber As String)
         ' The status must be Locked before SaveChanges runs, so that SaveChanges does not replace
         ' it with a status from validation. This path bypasses the locked check in btnSave_Click.
-        _reportRecord.Status = CertificateStatus.Locked
+        _reportRecord.Status = CertificateStatus.Submitted
         _reportRecord.ReportReferenceNumber = reportReferenceNumber
         btnSave.Enabled = False
         Text = "Report Entry : Locked"
@@ -547,7 +547,7 @@ Public Class AdvisoryReportEntryForm
 
     Public Sub UnlockReport()
         ' SaveChanges then replaces Valid with the status from validation.
-        _reportRecord.Status = CertificateStatus.Valid
+        _reportRecord.Status = CertificateStatus.Completed
         _reportRecord.ReportReferenceNumber = String.Empty
         btnSave.Enabled = True
         Text = "Report Entry"

@@ -56,7 +56,7 @@ Public Class AdvisorySummaryScreen
   Private Sub ResetSubmittedStatus()
     ' Only Final counts as locked. Complete is a different status, used below to find a DEC for
     ' joint lodgement.
-    Dim alreadyCompleted As Boolean = (DirectCast(ParentForm, AdvisoryReportEntryForm).ReportStatus = CertificateStatus.Final)
+    Dim alreadyCompleted As Boolean = (DirectCast(ParentForm, AdvisoryReportEntryForm).ReportStatus = CertificateStatus.Submitted)
     If alreadyCompleted Then
       linkRRN.Text = DirectCast(ParentForm, AdvisoryReportEntryForm).ReportReferenceNumber
     Else
@@ -203,7 +203,7 @@ Public Class AdvisorySummaryScreen
           'Save changes to the Display Energy Certificate
           If String.IsNullOrEmpty(jointWriter.ErrorMessage) Then
             completeRecord.ReportReferenceNumber = jointWriter.CertificateReportReferenceNumber
-            completeRecord.Status = CertificateStatus.Final
+            completeRecord.Status = CertificateStatus.Submitted
 
             Dim db As DataAccess.IDatabase = Database.DefaultDatabase.GetOleDbDatabase()
             db.Certificates.Update(completeRecord)
@@ -322,7 +322,7 @@ Public Class AdvisorySummaryScreen
     Dim db As DataAccess.IDatabase = Database.DefaultDatabase.GetOleDbDatabase()
     Dim certificateRecords As System.ComponentModel.BindingList(Of CertificateRecord) = db.Certificates.LoadCertificateRecords(buildingID)
     For Each record As CertificateRecord In certificateRecords
-      If record.Status = CertificateStatus.Complete Then
+      If record.Status = CertificateStatus.Completed Then
         current = record
         Exit For
       End If
@@ -359,7 +359,7 @@ Public Class AdvisorySummaryScreen
 
   Private Sub btnUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnlock.Click
     ' The status is checked again because it may have changed since the button was enabled.
-    If DirectCast(ParentForm, AdvisoryReportEntryForm).ReportStatus <> CertificateStatus.Final Then Return
+    If DirectCast(ParentForm, AdvisoryReportEntryForm).ReportStatus <> CertificateStatus.Submitted Then Return
 
     Dim msg As String = "This will unlock the current Advisory Report. This should only be performed if there was an issue with the submission of an Advisory Report, and modifications need to be made." & vbNewLine & vbNewLine & _
                         "Are you sure you wish to proceed?"

@@ -108,8 +108,8 @@ Public Class AirConditioningEntry
 
             ' The inspection question opens once an output is known or an estimated band has been
             ' chosen.
-            Me.lblHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Undefined)
-            Me.cmbHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Undefined)
+            Me.lblHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered)
+            Me.cmbHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered)
 
         End With
 
@@ -128,7 +128,7 @@ Public Class AirConditioningEntry
                 combo.SelectedIndex = 1
             Case YesNoAnswer.Yes
                 combo.SelectedIndex = 0
-            Case YesNoAnswer.Undefined
+            Case YesNoAnswer.Unanswered
                 combo.SelectedIndex = -1
         End Select
 
@@ -139,7 +139,7 @@ Public Class AirConditioningEntry
         Select Case combo.SelectedIndex
 
             Case -1
-                Return YesNoAnswer.Undefined
+                Return YesNoAnswer.Unanswered
             Case 0
                 Return YesNoAnswer.Yes
             Case 1
@@ -170,13 +170,13 @@ Public Class AirConditioningEntry
     Private Sub SetEstimatedOutput(ByVal output As EstimatedOutputAnswer)
 
         Select Case output
-            Case EstimatedOutputAnswer.Under12kw
+            Case EstimatedOutputAnswer.LessThan12kW
                 cmbEstimatedOutput.SelectedIndex = 0
-            Case EstimatedOutputAnswer._12kwTo250kw
+            Case EstimatedOutputAnswer.Between12And250kW
                 cmbEstimatedOutput.SelectedIndex = 1
-            Case EstimatedOutputAnswer.Over250kw
+            Case EstimatedOutputAnswer.GreaterThan250kW
                 cmbEstimatedOutput.SelectedIndex = 2
-            Case EstimatedOutputAnswer.Undefined
+            Case EstimatedOutputAnswer.Unanswered
                 cmbEstimatedOutput.SelectedIndex = -1
         End Select
 
@@ -187,13 +187,13 @@ Public Class AirConditioningEntry
         Select Case Me.cmbEstimatedOutput.SelectedIndex
 
             Case -1
-                Return EstimatedOutputAnswer.Undefined
+                Return EstimatedOutputAnswer.Unanswered
             Case 0
-                Return EstimatedOutputAnswer.Under12kw
+                Return EstimatedOutputAnswer.LessThan12kW
             Case 1
-                Return EstimatedOutputAnswer._12kwTo250kw
+                Return EstimatedOutputAnswer.Between12And250kW
             Case 2
-                Return EstimatedOutputAnswer.Over250kw
+                Return EstimatedOutputAnswer.GreaterThan250kW
         End Select
 
         Return Nothing
@@ -208,7 +208,7 @@ Public Class AirConditioningEntry
 
         Select Case state
 
-            Case AirConditioningInspectionState.Undefined
+            Case AirConditioningInspectionState.Unanswered
                 cmbHasReportBeenCommissioned.SelectedIndex = -1
             Case AirConditioningInspectionState.YesCompleted
                 cmbHasReportBeenCommissioned.SelectedIndex = 0
@@ -218,7 +218,7 @@ Public Class AirConditioningEntry
                 cmbHasReportBeenCommissioned.SelectedIndex = 2
             Case AirConditioningInspectionState.DontKnow
                 cmbHasReportBeenCommissioned.SelectedIndex = 3
-            Case AirConditioningInspectionState.NotApplicable
+            Case AirConditioningInspectionState.NotRelevant
                 cmbHasReportBeenCommissioned.SelectedIndex = 4
 
         End Select
@@ -230,7 +230,7 @@ Public Class AirConditioningEntry
         Select Case Me.cmbHasReportBeenCommissioned.SelectedIndex
 
             Case -1
-                Return AirConditioningInspectionState.Undefined
+                Return AirConditioningInspectionState.Unanswered
             Case 0
                 Return AirConditioningInspectionState.YesCompleted
             Case 1
@@ -240,7 +240,7 @@ Public Class AirConditioningEntry
             Case 3
                 Return AirConditioningInspectionState.DontKnow
             Case 4
-                Return AirConditioningInspectionState.NotApplicable
+                Return AirConditioningInspectionState.NotRelevant
 
         End Select
 

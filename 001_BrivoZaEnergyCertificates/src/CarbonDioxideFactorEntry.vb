@@ -115,7 +115,7 @@ Public Class CarbonDioxideFactorEntry
         ' ParentForm is Nothing until the control sits on a form, and then the warning keeps its
         ' current visibility.
         If Not Me.ParentForm Is Nothing Then
-            lblWarning.Visible = CType(Me.ParentForm, CertificateEntryForm).CertificateStatus = BrivoZa.EnergyCertificates.BusinessObjects.CertificateStatus.FromRoadmap
+            lblWarning.Visible = CType(Me.ParentForm, CertificateEntryForm).CertificateStatus = BrivoZa.EnergyCertificates.BusinessObjects.CertificateStatus.Submitted
         End If
 
         UpdateCarbonDioxideEmissions()

@@ -74,7 +74,7 @@ Public Class CertificateEntryForm
         Me.Cursor = Cursors.Default
 
         ' A locked record can be viewed but not saved from this window.
-        If _certificateRecord.Status = CertificateStatus.Locked Then
+        If _certificateRecord.Status = CertificateStatus.Submitted Then
             Me.btnSave.Enabled = False
             Me.Text = Me.Text & " : Locked"
         End If
@@ -114,7 +114,7 @@ Public Class CertificateEntryForm
 
         ' Locked certificates keep the benchmarks they were locked with. Unlock sets the status
         ' away from Locked before calling this, so the check runs then.
-        If _certificateRecord.Status = CertificateStatus.Locked Then Exit Sub
+        If _certificateRecord.Status = CertificateStatus.Submitted Then Exit Sub
 
         cipDAO = New CentralInformationPointXmlDAO(My.Settings.CIPDatabase)
         results = cipDAO.LoadBenchmarkCategories()
@@ -344,7 +344,7 @@ Public Class CertificateEntryForm
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        If _certificateRecord.Status = CertificateStatus.Locked Then
+        If _certificateRecord.Status = CertificateStatus.Submitted Then
             Exit Sub
         End If
 
@@ -388,14 +388,14 @@ Public Class CertificateEntryForm
             Case ValidationState.Warning, ValidationState.Success
                 ' A Locked status is never downgraded by saving. The rating fields are still
                 ' updated.
-                If _certificateRecord.Status <> CertificateStatus.Locked Then
-                    _certificateRecord.Status = CertificateStatus.ReadyForProduction
+                If _certificateRecord.Status <> CertificateStatus.Submitted Then
+                    _certificateRecord.Status = CertificateStatus.Completed
                 End If
                 _certificateRecord.OperationalRating = calculations.OperationalRating
                 _certificateRecord.OperationalRatingGrade = calculations.OperationalGrade
             Case ValidationState.Failure
-                If _certificateRecord.Status <> CertificateStatus.Locked Then
-                    _certificateRecord.Status = CertificateStatus.Incomplete
+                If _certificateRecord.Status <> CertificateStatus.Submitted Then
+                    _certificateRecord.Status = CertificateStatus.InProgress
                 End If
                 _certificateRecord.OperationalRating = Nothing
                 _certificateRecord.OperationalRatingGrade = String.Empty
@@ -518,7 +518,7 @@ Public Class CertificateEntryForm
         ' An offline-locked record is neither offered a save nor given an OK result.
         If Me.IsOfflineLocked() Then Exit Sub
 
-        If Me._certificateRecord.RequiresSave(Me._certificateData) And Me._certificateRecord.Status <> CertificateStatus.Locked Then
+        If Me._certificateRecord.RequiresSave(Me._certificateData) And Me._certificateRecord.Status <> CertificateStatus.Submitted Then
             Select Case MessageBox.Show("Do you wish to save changes to this certificate?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
                     Me.SaveChanges()
@@ -536,7 +536,7 @@ Public Class CertificateEntryForm
     Public Sub LockCertificate(ByVal rrn As String)
         ' The status is set before saving so that SaveChanges keeps it Locked and does not
         ' overwrite it.
-        _certificateRecord.Status = CertificateStatus.Locked
+        _certificateRecord.Status = CertificateStatus.Submitted
         _certificateRecord.ReportReferenceNumber = rrn
         Me.btnSave.Enabled = False
         Me.Text = "Certificate Entry : Locked"
@@ -546,7 +546,7 @@ Public Class CertificateEntryForm
     Public Sub UnlockCertificate()
         ' The status is cleared before the reference-data refresh, which does nothing while the
         ' record is Locked. The save may then set it to Incomplete if validation fails.
-        _certificateRecord.Status = CertificateStatus.ReadyForProduction
+        _certificateRecord.Status = CertificateStatus.Completed
         _certificateRecord.ReportReferenceNumber = String.Empty
         Me.UpdateCIPInformation()
         Me.UpdateBenchmarkScreens()
@@ -557,7 +557,7 @@ Public Class CertificateEntryForm
     Public Function IsOfflineLocked() As Boolean
         Dim db As DataAccess.IDatabase
 
-        db = DataAccess.Database.DefaultDatabase.GetOleDbDatabase
+        db = Database.DefaultDatabase.GetOleDbDatabase
 
         ' Unsaved records (Id 0) are never offline-locked, and no database lookup is made for
         ' them.

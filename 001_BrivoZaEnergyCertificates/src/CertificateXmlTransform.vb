@@ -207,7 +207,7 @@ Partial Public Class CertificateXmlTransform
     Writer.WriteValue(Math.Round(totalFloorArea, 2))
     Writer.WriteEndElement()
 
-    If _certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.Measured Then
+    If _certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.SeperatelyMeasured Then
       ' Note that using '1' keeps the original version 1 schema.
       Writer.WriteElementString("Separately-Metered-Electric-Heating", "1")
     Else
@@ -260,9 +260,9 @@ Partial Public Class CertificateXmlTransform
     Writer.WriteStartElement("Assessment-Period-Alignment")
     ' Any other alignment value leaves this element empty.
     Select Case _certificate.AssessmentPeriodAlignment
-      Case PeriodAlignment.StartOfMainHeatingFuel
+      Case PeriodAlignment.StartOfHeatingPeriod
         Writer.WriteString("Start Of Main Heating Fuel Period")
-      Case PeriodAlignment.EndOfMainHeatingFuel
+      Case PeriodAlignment.EndOfHeatingPeriod
         Writer.WriteString("End Of Main Heating Fuel Period")
     End Select
     Writer.WriteEndElement()
@@ -341,7 +341,7 @@ Partial Public Class CertificateXmlTransform
             ' This check matches only the exact text "Electricity", unlike the case-insensitive
             ' match on the heating fuel elsewhere.
             If Me._certificate.HeatingFuel.FuelName = "Electricity" Then
-              If Me._certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.Measured Then
+              If Me._certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.SeperatelyMeasured Then
                 ' Only the heating consumptions are renamed to Thermal. The other electricity
                 ' entries keep their fuel name as the element tag.
                 If consumption.IsHeating Then
@@ -505,11 +505,11 @@ Partial Public Class CertificateXmlTransform
           Select Case res.EnergyType
             Case RenewableEnergyTypes.Electricity
               energyType = "0"
-            Case RenewableEnergyTypes.Heat
+            Case RenewableEnergyTypes.Heating
               energyType = "1"
-            Case RenewableEnergyTypes.CoolingOrOtherOrFree
+            Case RenewableEnergyTypes.Cooling
               energyType = "3"
-            Case RenewableEnergyTypes.CHP
+            Case RenewableEnergyTypes.HeatingHeatPump
               energyType = "2"
             Case Else
               ' This throws after Energy-Source has already been opened, so the document is left
@@ -604,11 +604,11 @@ Partial Public Class CertificateXmlTransform
   Private Function GetEstimatedOutputText() As String
 
     Select Case _certificate.AirConditioningInspection.EstimatedOutput
-      Case EstimatedOutputAnswer.GreaterThan12kW
+      Case EstimatedOutputAnswer.LessThan12kW
         Return "1"
-      Case EstimatedOutputAnswer.From6kWTo12kW
+      Case EstimatedOutputAnswer.Between12And250kW
         Return "2"
-      Case EstimatedOutputAnswer.LessThan6kW
+      Case EstimatedOutputAnswer.GreaterThan250kW
         Return "3"
       Case Else
         ' An unset estimate gives an empty element.
@@ -620,15 +620,15 @@ Partial Public Class CertificateXmlTransform
   Private Function GetInspectionStateText() As String
 
     Select Case _certificate.AirConditioningInspection.InspectionState
-      Case AirConditioningInspectionState.InspectionCompleted
+      Case AirConditioningInspectionState.YesCompleted
         Return "1"
-      Case AirConditioningInspectionState.InspectionNotCompletedDueToLackOfAccess
+      Case AirConditioningInspectionState.YesCommissioned
         Return "2"
-      Case AirConditioningInspectionState.InspectionNotCompletedWaitingToOarToTakePlace
+      Case AirConditioningInspectionState.No
         Return "3"
-      Case AirConditioningInspectionState.NotApplicableOARCentrallyProgrammed
+      Case AirConditioningInspectionState.DontKnow
         Return "4"
-      Case AirConditioningInspectionState.NoCertificate
+      Case AirConditioningInspectionState.NotRelevant
         Return "5"
       Case Else
         ' Unrecognised states report the same code as centrally programmed.

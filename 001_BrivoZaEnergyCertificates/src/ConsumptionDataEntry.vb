@@ -128,7 +128,7 @@ Public Class ConsumptionDataEntry
             Else
                 Dim FuelName As String = f.FuelName
                 'Is this electricity, heating?
-                If FuelName = "Electricity" And f.IsHeating And _certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.True Then
+                If FuelName = "Electricity" And f.IsHeating And _certificate.ElectricitySeperatelyMeasured = HeatingElectricityMeasurement.SeperatelyMeasured Then
                     FuelName = "Electricity (Heating)"
                 End If
 

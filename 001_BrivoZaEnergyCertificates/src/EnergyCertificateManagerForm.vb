@@ -35,7 +35,7 @@ Public Class EnergyCertificateManagerForm
         ' Show warning if this is an evaluation version
         Dim currentLicenseType As LicenseType = Licensing.CurrentLicense.LicenseType
         ' Every licence other than SingleScheme gets the warning window.
-        If currentLicenseType <> BusinessObjects.LicenseType.SingleScheme Then
+        If currentLicenseType <> BusinessObjects.LicenseType.AccreditationScheme Then
             Dim warningForm As New WarningForm
             warningForm.MdiParent = Me
             warningForm.Show()
@@ -406,7 +406,7 @@ Public Class EnergyCertificateManagerForm
     Private Sub ConfigureMenus()
         ' Single-scheme licences cannot switch databases or create offline databases. The
         ' separator is hidden too, so the File menu does not show an empty divider above Exit.
-        If Licensing.CurrentLicense.LicenseType = BusinessObjects.LicenseType.SingleScheme Then
+        If Licensing.CurrentLicense.LicenseType = BusinessObjects.LicenseType.AccreditationScheme Then
             mnuSettingsSpecifyEM.Visible = False
             mnuSettingsSpecifyEM.Enabled = False
 
@@ -477,7 +477,7 @@ Public Class EnergyCertificateManagerForm
     Private Sub EnergyCertificateManagerForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         ' Register the current accreditation scheme
-        If Licensing.CurrentLicense.LicenseType = LicenseType.SingleScheme Then
+        If Licensing.CurrentLicense.LicenseType = LicenseType.AccreditationScheme Then
             ' This runs in Shown rather than Load so that any configuration dialog appears over
             ' the visible main window. If no service exists for the scheme, nothing happens.
             Dim service As IAccreditationSchemeService = ServiceManager.GetServiceForScheme(Licensing.CurrentLicense.AccreditationScheme)

@@ -79,7 +79,7 @@ Public Class LocateEnergyManager
         If Not File.Exists(offlineDatabasePath) Then Return False
 
         'Check the structure and contents of the database
-        Dim db As Database = New Database(offlineDatabasePath, BrivoZa.EnergyCertificates.DataAccess.DatabaseType.Offline)
+        Dim db As Database = New Database(offlineDatabasePath, BrivoZa.EnergyCertificates.DataAccess.DatabaseType.Access)
         If Not PerformDatabaseChecks(db) Then Return False
 
         'Also check that this is actually an offline database

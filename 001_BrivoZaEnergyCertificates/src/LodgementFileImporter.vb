@@ -167,7 +167,7 @@ Public Class LodgementFileImporter
         ' add the default heating fuel that LoadEnergyData would otherwise create.
         CheckIfADefaultCertificate()
         _certificate.NominatedDate = GetNominatedDate()
-        _certificate.CertificateSource = BusinessObjects.DECs.CertificateSource.Lodged
+        _certificate.CertificateSource = BusinessObjects.DECs.CertificateSource.LodgementFile
     End Sub
 
     ''' <summary>
@@ -458,9 +458,9 @@ Public Class LodgementFileImporter
         ' wording rejects the file.
         Select Case alignmentText.ToLower
             Case "start of main heating fuel period"
-                _certificate.AssessmentPeriodAlignment = BusinessObjects.DECs.PeriodAlignment.Start
+                _certificate.AssessmentPeriodAlignment = BusinessObjects.DECs.PeriodAlignment.StartOfHeatingPeriod
             Case "end of main heating fuel period"
-                _certificate.AssessmentPeriodAlignment = BusinessObjects.DECs.PeriodAlignment.End
+                _certificate.AssessmentPeriodAlignment = BusinessObjects.DECs.PeriodAlignment.EndOfHeatingPeriod
             Case Else
                 Throw New ImportParseException("File does not contain a valid assessment period alignment.")
         End Select
@@ -482,7 +482,7 @@ Public Class LodgementFileImporter
         ' even when this flag is absent.
         If NodeExists("NULLNS:Separately-Metered-Electric-Heating", nodeTechInfo) Then
             If GetNodeText("NULLNS:Separately-Metered-Electric-Heating", nodeTechInfo).ToLower = "true" Then
-                _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.Measured
+                _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.SeperatelyMeasured
             End If
         End If
     End Sub
@@ -522,7 +522,7 @@ Public Class LodgementFileImporter
             ' electricity is separately metered. Otherwise it is dropped from the list, but
             ' its fields below are still parsed and must still be valid.
             If fuelName.ToLower = "thermal" Then
-                If _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.Measured Then
+                If _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.SeperatelyMeasured Then
                     fuel.FuelName = "Electricity"
                     fuel.IsHeating = True
                 Else
@@ -566,7 +566,7 @@ Public Class LodgementFileImporter
             ' When the main heating fuel is electricity and it is separately metered, the
             ' converted thermal entry already carries IsHeating. Flagging the general
             ' electricity entry as well is skipped.
-            If mainHeatingFuelName = "Electricity" And _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.Measured Then
+            If mainHeatingFuelName = "Electricity" And _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.SeperatelyMeasured Then
                 Exit Sub
             End If
             ' Only the first fuel whose name matches is flagged. If no fuel matches the main
@@ -685,20 +685,20 @@ Public Class LodgementFileImporter
         If xmlType Is Nothing Then
             Select Case prefix.ToLower
                 Case "type1"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeA
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Electricity
                 Case "type2"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeB
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Heating
                 Case "type3"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeC
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Cooling
             End Select
         Else
             Select Case xmlType.InnerText
                 Case "0"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeA
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Electricity
                 Case "1"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeB
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Heating
                 Case "2"
-                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.TypeC
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Cooling
             End Select
         End If
     End Sub
@@ -804,9 +804,9 @@ Public Class LodgementFileImporter
         ' Only code "2" gives CY. Every other value, including an empty one, gives EN, but the
         ' element itself is required.
         If GetNodeText("CEPC:Language-Code", _nodeReportHeader) = "2" Then
-            _certificate.Language = BusinessObjects.DECs.CertificateLanguage.CY
+            _certificate.Language = BusinessObjects.DECs.CertificateLanguage.Welsh
         Else
-            _certificate.Language = BusinessObjects.DECs.CertificateLanguage.EN
+            _certificate.Language = BusinessObjects.DECs.CertificateLanguage.English
         End If
     End Sub
 
@@ -940,7 +940,7 @@ Public Class LodgementFileImporter
     Private Function ImportCertificateRecord() As BusinessObjects.CertificateRecord
         Dim record As New BusinessObjects.CertificateRecord
         record.ReportReferenceNumber = GetReportReferenceNumber()
-        record.Status = BusinessObjects.CertificateStatus.Active
+        record.Status = BusinessObjects.CertificateStatus.Submitted
         ' GetNominatedDate runs again here and gives the same value that was stored on the
         ' certificate.
         record.NominatedDate = GetNominatedDate()
@@ -1004,30 +1004,30 @@ Public Class LodgementFileImporter
     Private Shared Function GetAirConSurveyState(ByVal airConSurveyText As String) As BusinessObjects.DECs.AirConditioningInspectionState
         Select Case airConSurveyText
             Case "1"
-                Return BusinessObjects.DECs.AirConditioningInspectionState.NotInspected
+                Return BusinessObjects.DECs.AirConditioningInspectionState.YesCompleted
             Case "2"
-                Return BusinessObjects.DECs.AirConditioningInspectionState.Incomplete
+                Return BusinessObjects.DECs.AirConditioningInspectionState.YesCommissioned
             Case "3"
-                Return BusinessObjects.DECs.AirConditioningInspectionState.Complete
+                Return BusinessObjects.DECs.AirConditioningInspectionState.No
             Case "4"
-                Return BusinessObjects.DECs.AirConditioningInspectionState.NotComplete
+                Return BusinessObjects.DECs.AirConditioningInspectionState.DontKnow
             Case "5"
-                Return BusinessObjects.DECs.AirConditioningInspectionState.NotBeInspected
+                Return BusinessObjects.DECs.AirConditioningInspectionState.NotRelevant
             Case Else
-                Return BusinessObjects.DECs.AirConditioningInspectionState.Undefined
+                Return BusinessObjects.DECs.AirConditioningInspectionState.Unanswered
         End Select
     End Function
 
     Private Shared Function GetEstimatedOutputValue(ByVal estimatedText As String) As BusinessObjects.DECs.EstimatedOutputAnswer
         Select Case estimatedText
             Case "1"
-                Return BusinessObjects.DECs.EstimatedOutputAnswer.UsingAssessorKnowledge
+                Return BusinessObjects.DECs.EstimatedOutputAnswer.LessThan12kW
             Case "2"
-                Return BusinessObjects.DECs.EstimatedOutputAnswer.UsingCIBSEGuideB
+                Return BusinessObjects.DECs.EstimatedOutputAnswer.Between12And250kW
             Case "3"
-                Return BusinessObjects.DECs.EstimatedOutputAnswer.UsingDefaultLookup
+                Return BusinessObjects.DECs.EstimatedOutputAnswer.GreaterThan250kW
             Case Else
-                Return BusinessObjects.DECs.EstimatedOutputAnswer.Undefined
+                Return BusinessObjects.DECs.EstimatedOutputAnswer.Unanswered
         End Select
     End Function
 
@@ -1112,7 +1112,7 @@ Public Class LodgementFileImporter
         Try
             disclosure = CType([Enum].Parse(GetType(BusinessObjects.Assessors.RelatedDisclosureType), disclosureCode), BusinessObjects.Assessors.RelatedDisclosureType)
         Catch ex As ArgumentException
-            disclosure = BusinessObjects.Assessors.RelatedDisclosureType.None
+            disclosure = BusinessObjects.Assessors.RelatedDisclosureType.NoneMade
         End Try
         Return disclosure
 

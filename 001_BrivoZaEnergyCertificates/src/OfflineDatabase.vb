@@ -24,7 +24,7 @@ Public Class OfflineDatabase
 		stream.Write(My.Resources.ResourceFiles.BlankDatabase, 0, My.Resources.ResourceFiles.BlankDatabase.Length)
 		stream.Close()
 
-		Dim database As New Database(filePath, DataAccess.DatabaseType.OleDb)
+		Dim database As New Database(filePath, DataAccess.DatabaseType.Access)
 		database.AddRequiredTables()
 
 		Return New OfflineDatabase(filePath)
@@ -36,14 +36,14 @@ Public Class OfflineDatabase
 	''' after every copy step has run.
 	''' </summary>
 	Public Sub TakeDataOffline(ByVal group As SiteGroup)
-		Dim offlineDb As New Database(Path, DataAccess.DatabaseType.OleDb)
+		Dim offlineDb As New Database(Path, DataAccess.DatabaseType.Access)
 		OutputSites(offlineDb, group)
 		OutputDataSets(offlineDb, group)
 		OutputUtilities(offlineDb)
-		OutputDataItems(offlineDb, group, DataItemTable.[Enum])
-		OutputDataItems(offlineDb, group, DataItemTable.Boolean)
-		OutputDataItems(offlineDb, group, DataItemTable.[String])
-		OutputDataItems(offlineDb, group, DataItemTable.Numeric)
+		OutputDataItems(offlineDb, group, DataItemTable.DataElectricity)
+		OutputDataItems(offlineDb, group, DataItemTable.DataSolid)
+		OutputDataItems(offlineDb, group, DataItemTable.DataGeneral)
+		OutputDataItems(offlineDb, group, DataItemTable.DataProfile)
 		OutputBuildings(offlineDb, group)
 		OutputCertificates(offlineDb, group)
 		OutputAdvisoryReports(offlineDb, group)
@@ -54,7 +54,7 @@ Public Class OfflineDatabase
 	End Sub
 
 	Public Function CheckIsOfflineDatabase() As Boolean
-		Dim offlineDb As New Database(Path, DataAccess.DatabaseType.OleDb)
+		Dim offlineDb As New Database(Path, DataAccess.DatabaseType.Access)
 
 		Return (offlineDb.CheckDatabaseExists() AndAlso offlineDb.CheckIsOfflineDatabase())
 	End Function
@@ -68,7 +68,7 @@ Public Class OfflineDatabase
 		Dim results As New OfflineDatabaseImportResults()
 
 		Try
-			Dim offlineDb As New Database(Path, DataAccess.DatabaseType.OleDb)
+			Dim offlineDb As New Database(Path, DataAccess.DatabaseType.Access)
 			' Maps each building id from the offline file to the id it gets in the application
 			' database.
 			Dim map As New Dictionary(Of Integer, Integer)()

@@ -66,15 +66,15 @@ Public Class SelectRecommendations
 
         Select Case _payback
 
-            Case PaybackGroup.ThreeToFiveYears
+            Case PaybackGroup.LongTerm
                 bsRecommendations.DataSource = _report.LongTermRecommendations
                 grpRecommendations.Text = "Long Term Payback Recommendations"
 
-            Case PaybackGroup.oneToThreeYears
+            Case PaybackGroup.MediumTerm
                 bsRecommendations.DataSource = _report.MediumTermRecommendations
                 grpRecommendations.Text = "Medium Term Payback Recommendations"
 
-            Case PaybackGroup.underOneYear
+            Case PaybackGroup.ShortTerm
                 bsRecommendations.DataSource = _report.ShortTermRecommendations
                 grpRecommendations.Text = "Short Term Payback Recommendations"
 
@@ -149,13 +149,13 @@ Public Class SelectRecommendations
 
         Select Case _payback
 
-            Case PaybackGroup.underOneYear
+            Case PaybackGroup.ShortTerm
                 Return 15
 
-            Case PaybackGroup.oneToThreeYears
+            Case PaybackGroup.MediumTerm
                 Return 10
 
-            Case PaybackGroup.ThreeToFiveYears
+            Case PaybackGroup.LongTerm
                 Return 5
 
         End Select

@@ -34,7 +34,7 @@ Public Class ServiceManager
 
         ' On-demand licences get only their own scheme's service; every other licence type gets
         ' all services.
-        If Licensing.CurrentLicense.LicenseType = BusinessObjects.LicenseType.OnDemandLicense Then
+        If Licensing.CurrentLicense.LicenseType = BusinessObjects.LicenseType.AccreditationScheme Then
             _availableServices = New List(Of IAccreditationSchemeService)
             For Each service In listOfServices
                 If Licensing.CurrentLicense.AccreditationScheme = service.AccreditationScheme Then

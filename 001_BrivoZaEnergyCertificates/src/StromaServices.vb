@@ -29,7 +29,7 @@ Public Class StromaServices
 
     Public ReadOnly Property AccreditationScheme As BusinessObjects.AccreditationScheme Implements IAccreditationSchemeService.AccreditationScheme
         Get
-            Return BusinessObjects.AccreditationScheme.StromaNI
+            Return BusinessObjects.AccreditationScheme.Stroma
         End Get
     End Property
 
@@ -220,7 +220,7 @@ Public Class StromaServices
 
         ' Only the StromaNI register switches the endpoint. Other registers keep the client's
         ' default URL.
-        If register = BusinessObjects.Assessors.Register.StromaNI Then
+        If register = BusinessObjects.Assessors.Register.NorthernIreland Then
             _service.Url = "http://www.stromamembers.co.uk/StromaNIEPC.asmx"
         End If
 

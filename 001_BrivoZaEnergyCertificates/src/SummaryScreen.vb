@@ -143,7 +143,7 @@ Partial Public Class SummaryScreen
             Case BusinessObjects.LicenseType.Trial
                 MessageBox.Show("Lodgement files cannot be generated in the trial version." & vbCrLf & vbCrLf & "Please contact BrivoZa for licensing information.", "Trial Warning", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
-            Case BusinessObjects.LicenseType.Single
+            Case BusinessObjects.LicenseType.AccreditationScheme
                 Dim certificateScheme = BusinessObjects.AccreditationSchemeConverter.SchemeFromAssessorNumber(Me._certificate.Assessor.AssessorNumber)
                 If certificateScheme <> Licensing.CurrentLicense.AccreditationScheme Then
                     Dim schemeMessage = "Lodgement files may only be generated for assessors belonging to {0}."

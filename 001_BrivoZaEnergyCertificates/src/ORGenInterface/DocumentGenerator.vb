@@ -57,7 +57,7 @@ Namespace ORGenInterface
             ' Only Wales and Northern Ireland assessors are accepted. Any other register throws
             ' before the generator runs.
             Select Case assessor.Register
-                Case Register.Wales
+                Case Register.EnglandAndWales
                     reportType = "EN_W"
                 Case Register.NorthernIreland
                     reportType = "NI"

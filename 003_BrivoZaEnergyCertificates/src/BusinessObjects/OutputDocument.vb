@@ -6,6 +6,11 @@ Imports System.Drawing.Printing
 Namespace BusinessObjects
 	Public MustInherit Class OutputDocument
 
+		' PDFsharp finds no fonts of its own here, so every font (Arial, MigraDoc's Courier New) is served by the package's resolver, set once before any document is made.
+		Shared Sub New()
+			PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
+		End Sub
+
 	    #Region " Public Methods "
 
 		Public MustOverride Function CreatePrintDocument() As PrintDocument

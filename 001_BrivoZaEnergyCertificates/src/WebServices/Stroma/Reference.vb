@@ -449,6 +449,94 @@ Namespace WebServices.Stroma
     End Class
     
     ''' <summary>
+    ''' One address of an AddressResult.
+    ''' </summary>
+    <System.SerializableAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.4084.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://192.168.3.84/")>  _
+    Public Class AddressDetails
+        
+        Private addressLine1Field As String
+        
+        Private addressLine2Field As String
+        
+        Private addressLine3Field As String
+        
+        Private addressLine4Field As String
+        
+        Private cityField As String
+        
+        Private postCodeField As String
+        
+        Private uPRNField As String
+        
+        Public Property AddressLine1() As String
+            Get
+                Return Me.addressLine1Field
+            End Get
+            Set
+                Me.addressLine1Field = value
+            End Set
+        End Property
+        
+        Public Property AddressLine2() As String
+            Get
+                Return Me.addressLine2Field
+            End Get
+            Set
+                Me.addressLine2Field = value
+            End Set
+        End Property
+        
+        Public Property AddressLine3() As String
+            Get
+                Return Me.addressLine3Field
+            End Get
+            Set
+                Me.addressLine3Field = value
+            End Set
+        End Property
+        
+        Public Property AddressLine4() As String
+            Get
+                Return Me.addressLine4Field
+            End Get
+            Set
+                Me.addressLine4Field = value
+            End Set
+        End Property
+        
+        Public Property City() As String
+            Get
+                Return Me.cityField
+            End Get
+            Set
+                Me.cityField = value
+            End Set
+        End Property
+        
+        Public Property PostCode() As String
+            Get
+                Return Me.postCodeField
+            End Get
+            Set
+                Me.postCodeField = value
+            End Set
+        End Property
+        
+        Public Property UPRN() As String
+            Get
+                Return Me.uPRNField
+            End Get
+            Set
+                Me.uPRNField = value
+            End Set
+        End Property
+    End Class
+    
+    ''' <summary>
     ''' A property left as Nothing is omitted from the XML rather than sent empty.
     ''' </summary>
     <System.SerializableAttribute(),  _
