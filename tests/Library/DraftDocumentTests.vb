@@ -1,6 +1,12 @@
 Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.BusinessObjects.AdvisoryReports
 
+''' <summary>Drawing with GDI+ (libgdiplus under Mono) while other tests drive Windows Forms on other threads crashes the test host, so these run alone.</summary>
+<CollectionDefinition("Drawing", DisableParallelization:=True)>
+Public Class DrawingCollection
+End Class
+
+<Collection("Drawing")>
 Public Class DraftDocumentTests
 
     <Fact>

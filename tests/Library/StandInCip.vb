@@ -14,6 +14,8 @@ Friend Module StandInCip
         certificate.Site.Name = "Riverside House"
         certificate.Site.Address1 = "12 Mill Lane"
         certificate.Site.Postcode = "SW1A 1AA"
+        certificate.Site.Occupier = "Riverside Estates Ltd"
+        certificate.Site.InternalEnvironment = "Heating and Natural Ventilation"
 
         Dim office As New Benchmark(certificate)
         office.Name = "General office"
