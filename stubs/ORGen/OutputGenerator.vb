@@ -3,12 +3,12 @@
 ' folder as the lodgement file and hands back the file's full path. The codes it returns on failure
 ' are entries of 001's ErrorMessages resources:
 '   100  the XML has no Report node under its root
-'   200  the output folder can't be written
+'   1400 the output folder can't be written
 Namespace ORGen
     Public Class OutputGenerator
 
         Public Const ErrorNoReportNode As Integer = 100
-        Public Const ErrorOutputFolder As Integer = 200
+        Public Const ErrorOutputFolder As Integer = 1400
 
         ''' <summary>
         ''' errorCode is 0 on success, numberOfFilesGenerated 1, and lodgementFile and outputFilesDetail

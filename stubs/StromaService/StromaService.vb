@@ -130,7 +130,7 @@ Public Class StromaService
     ''' Writes an AddressResult: every address found, a message, and Success when one was found.
     ''' </summary>
     Private Shared Sub WriteAddresses(ByVal writer As XmlWriter, ByVal resultName As String, ByVal rows() As DataRow, ByVal wanted As String)
-        Console.WriteLine("{0} {1}: {2} address(es)", resultName, wanted, rows.Length)
+        Console.WriteLine("{0} {1}: {2} address(es)", resultName.Substring(0, resultName.Length - "Result".Length), wanted, rows.Length)
         writer.WriteStartElement(resultName, ServiceNamespace)
         writer.WriteStartElement("Address", ServiceNamespace)
         For Each row As DataRow In rows
