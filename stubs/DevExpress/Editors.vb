@@ -58,26 +58,16 @@ Namespace DevExpress.XtraEditors.Controls
     End Enum
 
     Public Class EditorButton
-        Public Property Kind As ButtonPredefines
-
         Public Sub New()
-            Me.New(ButtonPredefines.Ellipsis)
         End Sub
 
         Public Sub New(kind As ButtonPredefines)
-            Me.Kind = kind
         End Sub
     End Class
 
+    ''' <summary>A column of the look-up's drop-down list; the stand-in's list shows the display text alone.</summary>
     Public Class LookUpColumnInfo
-        Public Property FieldName As String
-        Public Property Caption As String
-        Public Property Width As Integer
-
         Public Sub New(fieldName As String, caption As String, width As Integer, formatType As FormatType, formatString As String, visible As Boolean, alignment As HorzAlignment, sortOrder As DevExpress.Data.ColumnSortOrder)
-            Me.FieldName = fieldName
-            Me.Caption = caption
-            Me.Width = width
         End Sub
     End Class
 

@@ -44,6 +44,15 @@ Namespace DevExpress.XtraGrid
         End Function
     End Class
 
+    ''' <summary>The table a grid shows its view in. It holds no data source of its own: its rows come from the view.</summary>
+    Friend Class GridTable
+        Inherits DataGridView
+
+        ''' <summary>Mono's table rebinds here and moves its current cell to the first row; with no data source there is nothing to rebind.</summary>
+        Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+        End Sub
+    End Class
+
     Public Class GridEmbeddedNavigator
         Public Property Name As String = ""
     End Class
@@ -56,7 +65,7 @@ Namespace DevExpress.XtraGrid
         Private _mainView As BaseView
         Private _initializing As Boolean
 
-        Friend ReadOnly Table As New DataGridView
+        Friend ReadOnly Table As New GridTable
 
         Public ReadOnly Property ViewCollection As New List(Of BaseView)
         Public ReadOnly Property RepositoryItems As New List(Of RepositoryItem)
@@ -177,13 +186,9 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
 
     Public Class GridHitInfo
         Public ReadOnly Property InRow As Boolean
-        Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Column As GridColumn
 
-        Friend Sub New(inRow As Boolean, rowHandle As Integer, column As GridColumn)
+        Friend Sub New(inRow As Boolean)
             Me.InRow = inRow
-            Me.RowHandle = rowHandle
-            Me.Column = column
         End Sub
     End Class
 
@@ -375,11 +380,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Function CalcHitInfo(pt As Point) As ViewInfo.GridHitInfo
             If _table IsNot Nothing Then
                 Dim hit As DataGridView.HitTestInfo = _table.HitTest(pt.X - _table.Left, pt.Y - _table.Top)
-                If hit.Type = DataGridViewHitTestType.Cell AndAlso hit.RowIndex >= 0 Then
-                    Return New ViewInfo.GridHitInfo(True, hit.RowIndex, ColumnAt(hit.ColumnIndex))
-                End If
+                Return New ViewInfo.GridHitInfo(hit.Type = DataGridViewHitTestType.Cell AndAlso hit.RowIndex >= 0)
             End If
-            Return New ViewInfo.GridHitInfo(False, Integer.MinValue, Nothing)
+            Return New ViewInfo.GridHitInfo(False)
         End Function
 
         Private Function GetRow(rowHandle As Integer) As Object
@@ -692,8 +695,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 If condition.Column IsNot Nothing AndAlso (condition.ApplyToRow OrElse condition.Column Is column) _
                     AndAlso condition.IsMet(GetRowCellValue(e.RowIndex, condition.Column)) Then style.BackColor = condition.Appearance.BackColor
             Next
+            If Not style.BackColor.IsEmpty Then e.CellStyle.BackColor = style.BackColor
+            Dim conditionColor As Color = style.BackColor
             RaiseEvent RowCellStyle(Me, New RowCellStyleEventArgs(e.RowIndex, column, style))
-            If Not style.BackColor.IsEmpty Then
+            ' A colour set by a RowCellStyle handler shows on the focused row too.
+            If style.BackColor <> conditionColor Then
                 e.CellStyle.BackColor = style.BackColor
                 e.CellStyle.SelectionBackColor = style.BackColor
                 e.CellStyle.SelectionForeColor = e.CellStyle.ForeColor
@@ -822,7 +828,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 If check IsNot Nothing Then check.RaiseCheckedChanged(check)
                 PostEditor()
             Else
-                ShowEditor(e.RowIndex, column)
+                ' Opened once the click is done, so the table taking the focus on mouse up does not close it.
+                _table.BeginInvoke(New Action(Sub() ShowEditor(e.RowIndex, column)))
             End If
         End Sub
 

@@ -23,12 +23,6 @@ Namespace DevExpress.XtraNavBar
 
     Public Class NavBarLinkEventArgs
         Inherits EventArgs
-
-        Public ReadOnly Property Link As NavBarItemLink
-
-        Public Sub New(link As NavBarItemLink)
-            Me.Link = link
-        End Sub
     End Class
 
     Public Class NavBarItem
@@ -90,8 +84,8 @@ Namespace DevExpress.XtraNavBar
             End Set
         End Property
 
-        Friend Sub PerformClick(link As NavBarItemLink)
-            If Enabled Then RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs(link))
+        Friend Sub PerformClick()
+            If Enabled Then RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs())
         End Sub
     End Class
 
@@ -240,7 +234,7 @@ Namespace DevExpress.XtraNavBar
         Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
             MyBase.OnMouseClick(e)
             Dim link As NavBarItemLink = LinkAt(e.Location)
-            If link IsNot Nothing Then link.Item.PerformClick(link)
+            If link IsNot Nothing Then link.Item.PerformClick()
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

@@ -56,12 +56,10 @@ Namespace DevExpress.Utils
 
     Public Class AppearanceOptions
         Public Property UseBackColor As Boolean
-        Public Property UseFont As Boolean
     End Class
 
     Public Class AppearanceObject
         Public Property BackColor As Color = Color.Empty
-        Public Property ForeColor As Color = Color.Empty
         Public Property Font As System.Drawing.Font
         Public ReadOnly Property Options As New AppearanceOptions
         Public ReadOnly Property TextOptions As New TextOptions
@@ -87,7 +85,6 @@ Namespace DevExpress.Utils
         Implements ISupportInitialize
 
         Public ReadOnly Property Images As New List(Of Image)
-        Public Property ImageSize As New Size(16, 16)
 
         Public Sub New()
         End Sub

@@ -7,6 +7,7 @@ Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Grid
 
 ''' <summary>An editable grid set up as the other-recommendations screen sets up its carbon impact column.</summary>
+<Collection("Windows Forms")>
 Public Class EditableGridTests
 
     <Fact>

@@ -2,6 +2,11 @@ Imports System.Drawing
 Imports System.Reflection
 Imports System.Windows.Forms
 
+''' <summary>Windows Forms under Mono crashes the test host when forms live on several test threads at once, so these tests run alone.</summary>
+<CollectionDefinition("Windows Forms", DisableParallelization:=True)>
+Public Class WindowsFormsCollection
+End Class
+
 ''' <summary>Shows a control on a form and reaches the grid table inside it as a user would.</summary>
 Friend Class GridHost
     Implements IDisposable

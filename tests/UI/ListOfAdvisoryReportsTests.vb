@@ -1,6 +1,7 @@
 Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.UI
 
+<Collection("Windows Forms")>
 Public Class ListOfAdvisoryReportsTests
 
     Private Shared Function NewReport(buildingId As Integer, status As CertificateStatus, rrn As String) As AdvisoryReportRecord

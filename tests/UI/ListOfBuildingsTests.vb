@@ -1,6 +1,7 @@
 Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.UI
 
+<Collection("Windows Forms")>
 Public Class ListOfBuildingsTests
 
     Private Shared Function NewBuilding(siteId As Integer, name As String) As Building

@@ -5,16 +5,16 @@ Imports BrivoZa.EnergyCertificates.BusinessObjects.DECs
 Imports BrivoZa.EnergyCertificates.DataAccess
 Imports BrivoZa.EnergyCertificates.UI
 
+<Collection("Windows Forms")>
 Public Class ListOfCertificatesTests
 
     Private Shared Function NewCertificate(buildingId As Integer, status As CertificateStatus) As CertificateRecord
         Dim text As New StringWriter()
-        Call New XmlSerializer(GetType(CertificateData)).Serialize(text, New CertificateData())
+        Call New XmlSerializer(GetType(CertificateData)).Serialize(text, StandInCip.OfficeCertificate())
         Return New CertificateRecord() With {.BuildingId = buildingId, .Status = status, .SavedCertificateData = text.ToString()}
     End Function
 
-    ''' <summary>The CIP stand-in data in stubs/CIP, found from the test's output folder.</summary>
-    Private Shared ReadOnly Cip As ICentralInformationPointDAO = New CentralInformationPointXmlDAO(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/CIP/CIP.xml"))
+    Private Shared ReadOnly Cip As ICentralInformationPointDAO = New CentralInformationPointXmlDAO(StandInCip.CipFile)
 
     <Fact>
     Public Sub ShowsTheBuildingsCertificatesWithTheirStatusAndSelectsAnAddedOne()
