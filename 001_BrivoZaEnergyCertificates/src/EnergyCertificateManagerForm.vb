@@ -23,6 +23,9 @@ Public Class EnergyCertificateManagerForm
     ''' certificate list boxes and configure the menus.
     ''' </summary>
     Private Sub EnergyCertificateManagerForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again from inside it when ShowInTaskbar below recreates the handle.
+        If _siteList IsNot Nothing Then Exit Sub
+
         ' Load windows to show the list of sites/certificates
         LoadSiteAndCertificateWindows()
 
