@@ -145,6 +145,30 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub TheEnergyManagerFolderIsOpenedThroughItsIniFile()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        For Each name As String In {"EM.ini", "EM.exe", "EM.mdb"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EnergyManager", name), Path.Combine(folder, name))
+        Next
+        Try
+            Dim ini As New IniFile(Path.Combine(folder, "EM.ini"))
+            Assert.Equal("None", ini.GetString("options", "SQL_connection_string", "x"))
+            Dim program As New Database(folder)
+            Assert.True(program.CheckDatabaseExists(), program.ErrorMessage)
+            Assert.True(program.AddRequiredTables(), program.ErrorMessage)
+            Assert.Equal(4, program.GetOleDbDatabase().Sites.LoadSites(SiteGroup.AllSites).Count)
+
+            ini.Write("options", "database_path", Path.Combine(folder, "elsewhere"))
+            Dim moved As New Database(folder)
+            Assert.False(moved.CheckDatabaseExists())
+            Assert.Contains("elsewhere", moved.ErrorMessage)
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EngineErrorsSurfaceAsOleDbException()
         Dim missing As New Database(Path.Combine(Path.GetTempPath(), "no-such-file.mdb"), DatabaseType.Access)
         Assert.False(missing.CheckDatabaseExists())
