@@ -333,6 +333,7 @@ Public Class AdvisoryReportEntryForm
         _cipData = cipData
 
         BuildInterface()
+        _entryScreens.ForEach(Sub(screen) KeepUnsetDates(screen.EntryScreen))
     End Sub
 
     ''' <summary>

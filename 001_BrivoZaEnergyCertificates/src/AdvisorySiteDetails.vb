@@ -42,6 +42,14 @@ Public Class AdvisorySiteDetails
         txtPostcode.Text = ReportSite.ReformatPostCode(txtPostcode.Text)
     End Sub
 
+    ''' <summary>
+    ''' As in SiteDetails: the choice is written to the site at once, since Mono's binding writes a
+    ''' SelectedItem bound OnPropertyChanged neither on change nor on validation.
+    ''' </summary>
+    Private Sub cmbInternalEnvironment_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbInternalEnvironment.SelectedIndexChanged
+        cmbInternalEnvironment.DataBindings.Item("SelectedItem").WriteValue()
+    End Sub
+
 #End Region
 
     Public Sub UpdateBindings() Implements IReportDataEntry.UpdateBindings
@@ -91,6 +99,7 @@ Public Class AdvisorySiteDetails
             .Address4 = address.Town
             .Postcode = address.PostCode
         End With
+        bsSite.ResetBindings(False)
         MessageBox.Show("Site address successfully updated.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 

@@ -471,6 +471,7 @@ Public Class CertificateEntryForm
 
         For Each entryScreen As EntryScreenItem In Me._entryScreens
             AddHandler entryScreen.NavBar.LinkClicked, AddressOf navBarItemClicked
+            KeepUnsetDates(entryScreen.EntryScreen)
         Next
     End Sub
     Public ReadOnly Property CertificateValidationState As ValidationState

@@ -501,7 +501,7 @@ Partial Public Class CertificateXmlTransform
           Writer.WriteElementString("End-Date", res.PeriodEnd.AddDays(1).ToString(DATE_FORMAT))
           Dim [type] As String = res.Name
           Dim energyType As String = String.Empty
-          ' These codes do not follow the enum order: CHP is "2" and cooling is "3".
+          ' The codes are the enum values, as LodgementFileImporter reads them back.
           Select Case res.EnergyType
             Case RenewableEnergyTypes.Electricity
               energyType = "0"

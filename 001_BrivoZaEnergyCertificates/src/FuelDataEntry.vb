@@ -73,6 +73,9 @@ Class FuelDataEntry
         txtCustomFuelName.Visible = False
       Else
         bsFuel.DataSource = _fuelData
+        ' Mono's BindingSource passes on no change of the item it already holds, so the
+        ' controls are refreshed here (after Get Data replaced or merged the figures).
+        bsFuel.ResetBindings(False)
         chkHasFuel.Checked = True
         ' A heating fuel cannot be switched off or have its period changed here. Only the amount
         ' and the estimate flag stay editable.

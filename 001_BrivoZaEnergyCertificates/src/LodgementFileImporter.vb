@@ -477,11 +477,10 @@ Public Class LodgementFileImporter
     Private Sub LoadMeasuredElectricityFlag()
         Dim nodeTechInfo As XmlNode = GetTechnicalInformationNode()
 
-        ' Only the text "true", in any case, marks the heating electricity as measured. "1" or
-        ' "yes" leave the default, unlike IsXMLBooleanTrue. Technical-Information is required
-        ' even when this flag is absent.
+        ' "true", "1" or "yes" (CertificateXmlTransform writes "1") marks the heating electricity
+        ' as measured. Technical-Information is required even when this flag is absent.
         If NodeExists("NULLNS:Separately-Metered-Electric-Heating", nodeTechInfo) Then
-            If GetNodeText("NULLNS:Separately-Metered-Electric-Heating", nodeTechInfo).ToLower = "true" Then
+            If IsXMLBooleanTrue(GetNodeText("NULLNS:Separately-Metered-Electric-Heating", nodeTechInfo)) Then
                 _certificate.ElectricitySeperatelyMeasured = BusinessObjects.DECs.HeatingElectricityMeasurement.SeperatelyMeasured
             End If
         End If
@@ -698,6 +697,8 @@ Public Class LodgementFileImporter
                 Case "1"
                     source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Heating
                 Case "2"
+                    source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.HeatingHeatPump
+                Case "3"
                     source.EnergyType = BusinessObjects.DECs.RenewableEnergyTypes.Cooling
             End Select
         End If

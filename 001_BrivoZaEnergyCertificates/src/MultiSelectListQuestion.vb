@@ -60,6 +60,15 @@ Public Class MultiSelectListQuestion
     End Function
 
     ''' <summary>
+    ''' As in ComboBoxQuestion: any change is reported when some answer enables questions, so that
+    ''' clearing an enabling answer also switches its questions off.
+    ''' </summary>
+    Private Sub lbAnswers_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lbAnswers.SelectedIndexChanged
+        If _question Is Nothing Then Return
+        If _question.Answers.Any(Function(answer) answer.EnableQuestionCodes.Count > 0) Then RaiseEvent QuestionSelectionChanged(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
     ''' This only adds selections and never clears existing ones. Every response matching this
     ''' question is applied. Saved references not found in the list are ignored.
     ''' </summary>

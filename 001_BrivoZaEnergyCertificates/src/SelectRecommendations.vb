@@ -82,7 +82,7 @@ Public Class SelectRecommendations
 
         'Now update the Available and included recommendation collections since the advisor may have already removed items from the available collection earlier.
 
-        For Each rec As Recommendation In bsRecommendations
+        For Each rec As Recommendation In bsRecommendations.Cast(Of Recommendation)().ToList()
 
             Dim cipMatch As CIPRecommendation = Nothing
 

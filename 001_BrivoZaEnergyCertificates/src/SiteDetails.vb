@@ -247,6 +247,7 @@ Public Class SiteDetails
                     .Address4 = address.Town
                     .Postcode = address.PostCode
                 End With
+                bsSite.ResetBindings(False)
 
                 MessageBox.Show("Site address successfully updated.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
 

@@ -29,6 +29,14 @@ Public Class SummaryInformationEntry
         dtpInspectionDate.Value = _report.InspectionDate
     End Sub
 
+    ''' <summary>
+    ''' The chosen fuel is written to the report at once: Mono's binding writes a drop-down list's
+    ''' Text neither on change nor on validation.
+    ''' </summary>
+    Private Sub cmbFuel_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbFuel1.SelectedIndexChanged, cmbFuel2.SelectedIndexChanged, cmbFuel3.SelectedIndexChanged
+        DirectCast(sender, ComboBox).DataBindings("Text").WriteValue()
+    End Sub
+
     Private Shared Function GetFuels() As List(Of String)
         Dim dao As DataAccess.ICentralInformationPointDAO = New DataAccess.CentralInformationPointXmlDAO(My.Settings.CIPDatabase)
         Dim fuels As New List(Of String)

@@ -39,13 +39,12 @@ Partial Public Class VerifiedCertificateWriter
             Me.OutputPath, DECRRN) Then
 
             Me.LodgementFile = outputGenerator.LodgementFile
+            ' Replaces the generated number, so read ReportReferenceNumber only after Generate
+            ' returns.
+            _reportReferenceNumber = GetDECReferenceFromFile(DECRRN)
         Else
             Me.ErrorMessage = outputGenerator.ErrorMessage
         End If
-
-        ' This runs whether or not GenerateDocuments succeeded. It replaces the generated
-        ' number, so read ReportReferenceNumber only after Generate returns.
-        _reportReferenceNumber = GetDECReferenceFromFile(DECRRN)
     End Sub
 
 End Class

@@ -149,12 +149,11 @@ Public Class VerifiedJointDocumentWriter
 
 		If docGen.GenerateDocuments(_certificate.Assessor, xmlDoc, OutputPath, lodgementPath) Then
 			LodgementFile = docGen.LodgementFile
+			_certificateRRN = GetDECReferenceFromFile(lodgementPath)
+			_reportRRN = GetARReferenceFromFile(lodgementPath)
 		Else
 			ErrorMessage = docGen.ErrorMessage
 		End If
-
-		_certificateRRN = GetDECReferenceFromFile(lodgementPath)
-		_reportRRN = GetARReferenceFromFile(lodgementPath)
 	End Sub
 
 End Class
@@ -199,11 +198,10 @@ Public Class VerifiedReportWriter
 
 		If docGen.GenerateDocuments(_report.Assessor, xmlDoc, OutputPath, lodgementPath) Then
 			LodgementFile = docGen.LodgementFile
+			_reportReferenceNumber = GetARReferenceFromFile(lodgementPath)
 		Else
 			ErrorMessage = docGen.ErrorMessage
 		End If
-
-		_reportReferenceNumber = GetARReferenceFromFile(lodgementPath)
 	End Sub
 
 End Class

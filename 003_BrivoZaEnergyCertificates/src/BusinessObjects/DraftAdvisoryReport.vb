@@ -77,9 +77,10 @@ Public Class DraftAdvisoryReport
         markup.Replace("[BUILDING_DESCRIPTION]", _report.SummaryData.BuildingDescription)
         markup.Replace("[BUILDING_ENVIRONMENT]", _report.Site.InternalEnvironment)
         ' MigraDoc DDL needs "\linebreak" to keep multi-line text in one paragraph. The trailing
-        ' space ends the keyword before the next word.
-        markup.Replace("[ONSITE_RENEWABLES]", _report.SummaryData.Renewables.Replace(ControlChars.NewLine, "\linebreak "))
-        markup.Replace("[SEPERABLE_ENERGY]", _report.SummaryData.Seperables.Replace(ControlChars.NewLine, "\linebreak "))
+        ' space ends the keyword before the next word. A text box under Mono ends its lines with a
+        ' bare line feed.
+        markup.Replace("[ONSITE_RENEWABLES]", _report.SummaryData.Renewables.Replace(ControlChars.NewLine, "\linebreak ").Replace(vbLf, "\linebreak "))
+        markup.Replace("[SEPERABLE_ENERGY]", _report.SummaryData.Seperables.Replace(ControlChars.NewLine, "\linebreak ").Replace(vbLf, "\linebreak "))
 
         ' A postcode in the BT area gets "Advisory Report" with the article "an". Every other
         ' postcode gets "Recommendation Report" with "a".

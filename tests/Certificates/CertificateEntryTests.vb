@@ -1,0 +1,129 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BrivoZa.EnergyCertificates.BusinessObjects
+Imports BrivoZa.EnergyCertificates.BusinessObjects.DECs
+Imports BrivoZa.EnergyCertificates.BusinessObjects.EnergyManager
+Imports BrivoZa.EnergyCertificates.DataAccess
+Imports BrivoZa.EnergyCertificates.UI
+
+''' <summary>
+''' J14, J15, J19, J21 and J17 on a private copy of the stand-in database that the program uses as its
+''' own: the entry form, the list form, the meter-data dialog and the preview, driven as the user drives them.
+''' </summary>
+<Collection("Windows Forms")>
+Public Class CertificateEntryTests
+    Implements IDisposable
+
+    Private ReadOnly _database As New EnergyManagerCopy()
+    Private ReadOnly _building As New Building With {.SiteId = 1, .Name = "Main block"}
+    Private ReadOnly _cip As New CentralInformationPointXmlDAO(StandInCip.CipFile)
+
+    Public Sub New()
+        ProgramSettings.UseStandInCip()
+        UseAsProgramDatabase(_database.Program)
+        _database.Dao.Buildings.Add(_building)
+    End Sub
+
+    Private Shared Sub UseAsProgramDatabase(database As Database)
+        GetType(Database).GetField("_defaultDatabase", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, database)
+    End Sub
+
+    ''' <summary>The England sample lodgement file, imported and stored as ImportManager stores it.</summary>
+    Private Function StoredSubmittedCertificate() As CertificateRecord
+        Dim record As CertificateRecord = New FileImporter().CreateCertificateRecord(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Certificates", "Lodgement-cepc.xml"))
+        record.BuildingId = _building.Id
+        _database.Dao.Certificates.Add(record)
+        Return record
+    End Function
+
+    Private Function Stored() As CertificateRecord
+        Return _database.Dao.Certificates.LoadCertificateRecords(_building.Id).Single()
+    End Function
+
+    <Fact>
+    Public Sub UnlockingSavesACompletedCertificateAndAFailingOneIsSavedInProgressWithoutRating()
+        Dim form As New CertificateEntryForm()
+        form.EditExistingCertificate(StoredSubmittedCertificate())
+        form.Show()
+        Application.DoEvents()
+
+        form.UnlockCertificate()
+        Assert.Equal({"Completed", "97", "D", ""}, {Stored().Status.ToString(), Stored().OperationalRating.ToString(), Stored().OperationalRatingGrade, Stored().ReportReferenceNumber})
+
+        DirectCast(form.Controls.Find("btnNext", True).Single(), Button).PerformClick()
+        Dim postcode As TextBox = DirectCast(form.Controls.Find("txtPostcode", True).Single(), TextBox)
+        postcode.Text = ""
+        postcode.DataBindings("Text").WriteValue()
+        form.SaveChanges()
+        Assert.Equal({"InProgress", "0", ""}, {Stored().Status.ToString(), Stored().OperationalRating.ToString(), Stored().OperationalRatingGrade})
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DeletingNeedsTwoYesAnswersAndAnOfflineLockedCertificateIsRefused()
+        StoredSubmittedCertificate()
+        Dim list As New CertificateListForm()
+        Dim replies As New Dictionary(Of String, String) From {{"Delete Certificate", "Yes"}, {"Confirm Delete", "No"}}
+        Using answers As New Dialogs(replies)
+            SelectOnlyCertificate(list)
+            list.DeleteCertificate()
+            replies("Confirm Delete") = "Yes"
+            list.DeleteCertificate()
+            Assert.Equal({"Delete Certificate", "Confirm Delete", "Delete Certificate", "Confirm Delete"}, answers.Titles)
+            Assert.Empty(_database.Dao.Certificates.LoadCertificateRecords(_building.Id))
+
+            StoredSubmittedCertificate()
+            _database.Program.AddOfflineTable()
+            _database.Program.AddOfflineData()
+            UseAsProgramDatabase(New Database(_database.File, DatabaseType.Access))
+            SelectOnlyCertificate(list)
+            list.DeleteCertificate()
+            Assert.Equal("Cannot Delete", answers.Titles.Last())
+            Assert.Single(_database.Dao.Certificates.LoadCertificateRecords(_building.Id))
+        End Using
+        list.Dispose()
+    End Sub
+
+    Private Sub SelectOnlyCertificate(list As CertificateListForm)
+        DirectCast(list.Controls.Find("ucListOfCertificates", True).Single(), ListOfCertificates).ResetCertificateList(_database.Dao, _building, _cip)
+    End Sub
+
+    <Fact>
+    Public Sub MeterReadingsAreOfferedWithTheBestYearTickedAndReplaceOrMergeIntoTheFuel()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        Dim gas As New ImportedData() With {.DataSet = _database.Dao.DataSets.LoadDataSets(_building.Id).Single(Function(d) d.Utility = "Gas")}
+        Using dialog As New SelectConsumptions() With {.ImportedData = gas, .Certificate = certificate}
+            dialog.Show()
+            Application.DoEvents()
+            DirectCast(dialog.Controls.Find("btnOk", True).Single(), Button).PerformClick()
+        End Using
+
+        Assert.Equal({#1/1/2025#, #12/31/2025#}, {gas.CalculateStartDate(), gas.CalculateEndDate()})
+        ' As DataSetsForCertificate does for two accounts of one utility: the first replaces, the next is added to it.
+        certificate.HeatingFuel.Replace(gas)
+        Assert.Equal(241800.0, certificate.HeatingFuel.Consumption)
+        certificate.HeatingFuel.Merge(gas)
+        Assert.Equal(483600.0, certificate.HeatingFuel.Consumption)
+    End Sub
+
+    <Fact>
+    Public Sub TheTechnicalTablePreviewShowsItsPage()
+        Dim table As New DraftTechnicalTable()
+        table.Certificate = StandInCip.OfficeCertificate()
+        table.Generate(String.Empty)
+        Using preview As New PreviewDocument() With {.Document = table}
+            preview.Show()
+            Dim label As ToolStripItem = DirectCast(preview.Controls.Find("tsPreview", True).Single(), ToolStrip).Items("tslblPageNum")
+            Dim waited As Stopwatch = Stopwatch.StartNew()
+            While label.Text <> "Page 1 of 1" AndAlso waited.Elapsed.TotalSeconds < 30
+                Application.DoEvents()
+            End While
+            Assert.Equal("Page 1 of 1", label.Text)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _database.Dispose()
+    End Sub
+
+End Class
