@@ -54,7 +54,7 @@ Public Class AdvisorySummaryScreen
   End Sub
 
   Private Sub ResetSubmittedStatus()
-    ' Only Final counts as locked. Complete is a different status, used below to find a DEC for
+    ' Only Submitted counts as locked. Completed is a different status, used below to find a DEC for
     ' joint lodgement.
     Dim alreadyCompleted As Boolean = (DirectCast(ParentForm, AdvisoryReportEntryForm).ReportStatus = CertificateStatus.Submitted)
     If alreadyCompleted Then
@@ -145,7 +145,7 @@ Public Class AdvisorySummaryScreen
 
     'Check to see if there is a DEC for this to allow a joint lodgement file to be generated 
     Dim generateJointFile As Boolean = False
-    ' The DEC must be Complete, not Final. If none is found, Nothing is returned and no joint file
+    ' The DEC must be Completed, not Submitted. If none is found, Nothing is returned and no joint file
     ' is offered.
     Dim completeRecord As CertificateRecord = GetFirstCompletedDEC()
 
@@ -224,7 +224,7 @@ Public Class AdvisorySummaryScreen
                           vbNewLine & vbNewLine & writer.ErrorMessage, _
                           "Error Generating Certificate", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
-          ' The lock must come before ResetSubmittedStatus, so that it reads Final and shows this
+          ' The lock must come before ResetSubmittedStatus, so that it reads Submitted and shows this
           ' RRN.
           DirectCast(ParentForm, AdvisoryReportEntryForm).LockReport(rrn)
           ResetSubmittedStatus()
@@ -352,9 +352,10 @@ Public Class AdvisorySummaryScreen
   End Sub
 
   Private Sub linkRRN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles linkRRN.Click
-    ' The link is only visible when the report is Final, so the text is an RRN here.
+    ' The link is only visible when the report is Submitted, so the text is an RRN here.
     Dim url As String = "https://find-energy-certificate.digital.communities.gov.uk/energy-certificate/" & linkRRN.Text
-    System.Diagnostics.Process.Start(url)
+    ' Mono's shell execute never falls back to xdg-open for a URL, so on Linux the URL is handed to it.
+    If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", """" & url & """") Else System.Diagnostics.Process.Start(url)
   End Sub
 
   Private Sub btnUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnlock.Click
@@ -368,7 +369,7 @@ Public Class AdvisorySummaryScreen
     End If
 
     ' The report is upgraded before rebinding so the screen shows the upgraded data.
-    ' UpdateBindings still sees Final here, which is why ResetSubmittedStatus runs again after
+    ' UpdateBindings still sees Submitted here, which is why ResetSubmittedStatus runs again after
     ' unlocking.
     _report.UpgradeToLatestVersion()
     UpdateBindings()
