@@ -536,7 +536,7 @@ Public Class AdvisoryReportEntryForm
     End Function
 
     Public Sub LockReport(reportReferenceNumber As String)
-        ' The status must be Locked before SaveChanges runs, so that SaveChanges does not replace
+        ' The status must be Submitted before SaveChanges runs, so that SaveChanges does not replace
         ' it with a status from validation. This path bypasses the locked check in btnSave_Click.
         _reportRecord.Status = CertificateStatus.Submitted
         _reportRecord.ReportReferenceNumber = reportReferenceNumber
