@@ -89,6 +89,9 @@ Public Class PreviousCertificateControl
             _previousCertificate.TotalCO2Heating = 0
             _previousCertificate.LZCSavings = 0
         End If
+        ' Mono's BindingSource passes on no property change of the item it holds, so the
+        ' controls are refreshed here and after each change below.
+        bsPreviousCertificate1.ResetBindings(False)
 
 
     End Sub
@@ -133,6 +136,7 @@ Public Class PreviousCertificateControl
         _previousCertificate.TotalCO2Electrical = summaryData.TotalTCO2Electrical
         _previousCertificate.TotalCO2Heating = summaryData.TotalTCO2Thermal
         _previousCertificate.LZCSavings = summaryData.TotalTCO2OSR
+        bsPreviousCertificate1.ResetBindings(False)
     End Sub
 
 
@@ -146,6 +150,7 @@ Public Class PreviousCertificateControl
         _previousCertificate.TotalCO2Electrical = 0
         _previousCertificate.TotalCO2Heating = 0
         _previousCertificate.LZCSavings = 0
+        bsPreviousCertificate1.ResetBindings(False)
 
     End Sub
 

@@ -111,19 +111,15 @@ Public Class CertificateEntryTests
         Dim table As New DraftTechnicalTable()
         table.Certificate = StandInCip.OfficeCertificate()
         table.Generate(String.Empty)
-        ' Without a printer (stubs/printer/setup.sh) the preview fails while painting; that fails the test instead of opening an error window.
-        Dim failure As Exception = Nothing
-        Dim onFailure As New Threading.ThreadExceptionEventHandler(Sub(sender, e) failure = e.Exception)
-        AddHandler Application.ThreadException, onFailure
-        Using preview As New PreviewDocument() With {.Document = table}
+        ' Without a printer (stubs/printer/setup.sh) the preview control says so in a message box and shows no page.
+        Using answers As New Dialogs(New Dictionary(Of String, String)), preview As New PreviewDocument() With {.Document = table}
             preview.Show()
             Dim label As ToolStripItem = DirectCast(preview.Controls.Find("tsPreview", True).Single(), ToolStrip).Items("tslblPageNum")
             Dim waited As Stopwatch = Stopwatch.StartNew()
-            While label.Text <> "Page 1 of 1" AndAlso failure Is Nothing AndAlso waited.Elapsed.TotalSeconds < 30
+            While label.Text <> "Page 1 of 1" AndAlso answers.Titles.Count = 0 AndAlso waited.Elapsed.TotalSeconds < 30
                 Application.DoEvents()
             End While
-            RemoveHandler Application.ThreadException, onFailure
-            Assert.Null(failure)
+            Assert.Empty(answers.Titles)
             Assert.Equal("Page 1 of 1", label.Text)
         End Using
     End Sub

@@ -21,10 +21,10 @@ Public Class RenewalTests
 
     <Fact>
     Public Sub ANewCertificateCarriesTheLatestSubmittedOneAndTheOneBeforeItForward()
+        Dim unsubmitted As CertificateRecord = Submitted(#1/31/2027#, 1)
+        unsubmitted.Status = CertificateStatus.Completed
         Dim list As New ListOfCertificates()
-        list.ResetCertificateList(FakeDatabase.Create({}, {Submitted(#1/31/2025#, 200000), Submitted(#1/31/2026#, 150000),
-            New CertificateRecord() With {.BuildingId = 5, .Status = CertificateStatus.InProgress, .NominatedDate = #1/31/2027#, .SavedCertificateData = Submitted(#1/31/2027#, 1).SavedCertificateData}}, {}),
-            New Building() With {.Id = 5}, _dao)
+        list.ResetCertificateList(FakeDatabase.Create({}, {Submitted(#1/31/2025#, 200000), Submitted(#1/31/2026#, 150000), unsubmitted}, {}), New Building() With {.Id = 5}, _dao)
 
         ' As CertificateListForm.NewCertificate and CreateCertificateRenewal do on Yes.
         Dim existing As CertificateRecord = list.GetExistingCompletedCertificate()
