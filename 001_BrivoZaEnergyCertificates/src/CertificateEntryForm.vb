@@ -112,8 +112,8 @@ Public Class CertificateEntryForm
         Dim newBenchmarks As BenchmarkCollection
         Dim errorDisplayed As Boolean
 
-        ' Locked certificates keep the benchmarks they were locked with. Unlock sets the status
-        ' away from Locked before calling this, so the check runs then.
+        ' Submitted certificates keep the benchmarks they were locked with. Unlock sets the status
+        ' away from Submitted before calling this, so the check runs then.
         If _certificateRecord.Status = CertificateStatus.Submitted Then Exit Sub
 
         cipDAO = New CentralInformationPointXmlDAO(My.Settings.CIPDatabase)
@@ -362,7 +362,7 @@ Public Class CertificateEntryForm
 
         screenResult = False
         ' Unlike Next, a failure here does not stop the save. The certificate is stored as
-        ' Incomplete.
+        ' InProgress.
         validationResult = DirectCast(_currentScreen.EntryScreen, IDataEntry).PerformValidation(False, screenResult)
         Select Case validationResult
             Case ValidationState.Success
@@ -386,7 +386,7 @@ Public Class CertificateEntryForm
 
         Select Case Me.CertificateValidationState
             Case ValidationState.Warning, ValidationState.Success
-                ' A Locked status is never downgraded by saving. The rating fields are still
+                ' A Submitted status is never downgraded by saving. The rating fields are still
                 ' updated.
                 If _certificateRecord.Status <> CertificateStatus.Submitted Then
                     _certificateRecord.Status = CertificateStatus.Completed
@@ -535,7 +535,7 @@ Public Class CertificateEntryForm
         End If
     End Sub
     Public Sub LockCertificate(ByVal rrn As String)
-        ' The status is set before saving so that SaveChanges keeps it Locked and does not
+        ' The status is set before saving so that SaveChanges keeps it Submitted and does not
         ' overwrite it.
         _certificateRecord.Status = CertificateStatus.Submitted
         _certificateRecord.ReportReferenceNumber = rrn
@@ -546,7 +546,7 @@ Public Class CertificateEntryForm
 
     Public Sub UnlockCertificate()
         ' The status is cleared before the reference-data refresh, which does nothing while the
-        ' record is Locked. The save may then set it to Incomplete if validation fails.
+        ' record is Submitted. The save may then set it to InProgress if validation fails.
         _certificateRecord.Status = CertificateStatus.Completed
         _certificateRecord.ReportReferenceNumber = String.Empty
         Me.UpdateCIPInformation()
