@@ -354,8 +354,7 @@ Public Class AdvisorySummaryScreen
   Private Sub linkRRN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles linkRRN.Click
     ' The link is only visible when the report is Submitted, so the text is an RRN here.
     Dim url As String = "https://find-energy-certificate.digital.communities.gov.uk/energy-certificate/" & linkRRN.Text
-    ' Mono's shell execute never falls back to xdg-open for a URL, so on Linux the URL is handed to it.
-    If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", """" & url & """") Else System.Diagnostics.Process.Start(url)
+    OpenWithSystem(url)
   End Sub
 
   Private Sub btnUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnlock.Click

@@ -355,8 +355,8 @@ Public Class EnergyCertificateManagerForm
     Private Sub mnuUserGuide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUserGuide.Click
         Dim userGuideFile As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "User Guide.pdf")
         ' The PDF is expected in the application folder and is opened with whatever program is
-        ' associated with .pdf files; Mono starts a document only through its opener (xdg-open).
-        If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", """" & userGuideFile & """") Else System.Diagnostics.Process.Start(userGuideFile)
+        ' associated with .pdf files.
+        OpenWithSystem(userGuideFile)
     End Sub
 
 #End Region

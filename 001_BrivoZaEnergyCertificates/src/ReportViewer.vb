@@ -168,8 +168,7 @@ Public Class ReportViewer
     Public Sub ExcelRun(ByVal fileName As String)
         ' Any failure to open the file is reported in a message box and never reaches the caller.
         On Error Resume Next
-        ' Mono starts a document only through its opener named as the program (xdg-open on Linux).
-        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & fileName & """") Else Process.Start(fileName)
+        OpenWithSystem(fileName)
         If Err.Number <> 0 Then
             MessageBox.Show("Error loading Excel." & vbCrLf & ErrorToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub

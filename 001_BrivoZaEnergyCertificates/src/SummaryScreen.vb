@@ -458,13 +458,7 @@ Partial Public Class SummaryScreen
         ' The link text is the report reference number. It is empty before submission, but the
         ' link is hidden then.
         Dim GoTo_url As String = "https://find-energy-certificate.digital.communities.gov.uk/energy-certificate/" & Me.linkRRN.Text
-        ' Mono's shell execute never falls back to xdg-open for a URL, so on Linux the URL is
-        ' handed to xdg-open itself.
-        If Environment.OSVersion.Platform = PlatformID.Unix Then
-            System.Diagnostics.Process.Start("xdg-open", """" & GoTo_url & """")
-        Else
-            System.Diagnostics.Process.Start(GoTo_url)
-        End If
+        OpenWithSystem(GoTo_url)
     End Sub
 
 End Class
