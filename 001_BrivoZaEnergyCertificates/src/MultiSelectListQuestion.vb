@@ -36,13 +36,15 @@ Public Class MultiSelectListQuestion
     Private Sub PopulateControl()
         lblQuestion.Text = String.Format("{0}: {1}", _question.Number, _question.Text)
         lbAnswers.Items.Clear()
-        lbAnswers.DataSource = _question.Answers
+        ' Filled through Items, not DataSource: a list bound to a data source goes back to its first
+        ' item under Mono when its last selected answer is cleared.
+        lbAnswers.Items.AddRange(_question.Answers.ToArray())
         lbAnswers.DisplayMember = "Text"
         lbAnswers.ValueMember = "Reference"
         ' The height fits every item plus 32 pixels. For example, 4 answers at an ItemHeight of 13
         ' give 4*13+32 = 84.
         lbAnswers.Height = _question.Answers.Count * lbAnswers.ItemHeight + 32
-        ' Binding can leave the first item selected. -1 makes the list start with nothing chosen.
+        ' -1 makes the list start with nothing chosen.
         lbAnswers.SelectedIndex = -1
     End Sub
 
@@ -51,7 +53,7 @@ Public Class MultiSelectListQuestion
         response.QuestionReference = _question.Reference
         ' A disabled question returns its reference with no selected answers.
         If Me.Enabled Then
-            ' The items are CIPAnswer objects because DataSource is the answer list.
+            ' The items are the question's CIPAnswer objects.
             For Each selectedAnswer As CIPAnswer In lbAnswers.SelectedItems
                 response.SelectedAnswers.Add(selectedAnswer.Reference)
             Next
