@@ -23,8 +23,10 @@ Public Class SiteListForm
         Dim currentdatabase = Database.DefaultDatabase.GetOleDbDatabase
 
         ' Replacing the data source resets the current row, which raises CurrentChanged and so
-        ' SelectedSiteChanged.
+        ' SelectedSiteChanged. Mono's BindingSource doesn't raise CurrentChanged for an empty list,
+        ' so an empty group raises SelectedSiteChanged here too.
         bsSites.DataSource = currentdatabase.Sites.LoadSites(CType(tscmbGroup.SelectedItem, SiteGroup))
+        If bsSites.Count = 0 Then RaiseEvent SelectedSiteChanged(Me, EventArgs.Empty)
 
     End Sub
 

@@ -84,6 +84,19 @@ Public Class SitesTests
     End Sub
 
     <Fact>
+    Public Sub AGroupWithoutSitesEmptiesTheBuildingList()
+        _em.Dao.Buildings.Add(New Building With {.SiteId = 1, .Name = "Library"})
+        ShowLists()
+        Assert.Equal({"Library"}, Column(_buildings, 0))
+
+        ' {Sites With Certificates}: no site has a certificate yet.
+        CType(ToolItem(_sites, "tscmbGroup"), ToolStripComboBox).SelectedIndex = 2
+        Assert.Empty(Column(_sites, 0))
+        Assert.Equal("Buildings", _buildings.Text)
+        Assert.Empty(Column(_buildings, 0))
+    End Sub
+
+    <Fact>
     Public Sub ABuildingIsAddedRenamedAndDeletedWithItsCertificatesAndReports()
         ShowLists()
         Using New Dialogs(New Dictionary(Of String, String), Typing("Hall"))
