@@ -26,7 +26,10 @@ Public Class ListOfBuildings
 
     Public Function AddNewBuilding() As Building
         ' The new building becomes the current item, so SelectedBuildingChanged is raised as well.
-        Return CType(bsBuildings.AddNew(), Building)
+        ' Mono's BindingSource.AddNew leaves the current item where it was, so the position is set.
+        Dim newBuilding As Building = CType(bsBuildings.AddNew(), Building)
+        bsBuildings.Position = bsBuildings.IndexOf(newBuilding)
+        Return newBuilding
     End Function
 
     Private Sub bsBuildings_CurrentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles bsBuildings.CurrentChanged

@@ -26,4 +26,17 @@ Public Class ListOfBuildingsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ANewBuildingIsTheSelectedOne()
+        Dim db = FakeDatabase.Create({NewBuilding(7, "North")}, {}, {})
+        Dim list As New ListOfBuildings()
+        Using host As New GridHost(list)
+            list.ResetList(db, 7)
+
+            Dim added As Building = list.AddNewBuilding()
+            Assert.Same(added, list.SelectedBuilding)
+            Assert.Equal(1, host.Table.CurrentCell.RowIndex)
+        End Using
+    End Sub
+
 End Class
