@@ -1,6 +1,6 @@
 ' Stand-in for DevExpress.XtraPrinting and DevExpress.XtraPrintingLinks (DevExpress WinForms): prints a
-' grid's rows, as the grid shows them, under a page header in a print preview, and exports them to an
-' Excel .xls file (written with NPOI).
+' grid's rows, as the grid shows them, under a page header in a print preview whose print button prints
+' them to the default printer, and exports them to an Excel .xls file (written with NPOI).
 Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Linq
@@ -103,6 +103,12 @@ Namespace DevExpress.XtraPrinting
         Protected Overrides Sub OnPrintPage(e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
             Dim g As Graphics = e.Graphics
+            ' libgdiplus places text on a printer's page in points whatever the page unit, so there the
+            ' page is laid out in points scaled to the hundredths of an inch the margins are given in.
+            If Not PrintController.IsPreview AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+                g.PageUnit = GraphicsUnit.Point
+                g.ScaleTransform(0.72!, 0.72!)
+            End If
             Dim area As Rectangle = e.MarginBounds
             Dim header As PageHeaderArea = DirectCast(_link.PageHeaderFooter, PageHeaderFooter).Header
             Dim headerText As String = String.Join(vbCrLf, header.Content.Where(Function(t) Not String.IsNullOrEmpty(t)))
@@ -172,9 +178,19 @@ Namespace DevExpress.XtraPrintingLinks
             CreateDocument()
         End Sub
 
+        ''' <summary>Its print button prints the document to the default printer.</summary>
         Public Sub ShowPreview()
             Using document As New DevExpress.XtraPrinting.TablePrintDocument(Me), preview As New PrintPreviewDialog()
                 preview.Document = document
+                ' Mono's preview only writes "do print here" for its print button, the toolbar button tagged 0,
+                ' and leaves its own preview controller on the document.
+                For Each bar As ToolBar In preview.Controls.OfType(Of ToolBar)()
+                    AddHandler bar.ButtonClick, Sub(sender, e)
+                                                    If Not Equals(e.Button.Tag, 0) Then Return
+                                                    document.PrintController = New StandardPrintController()
+                                                    document.Print()
+                                                End Sub
+                Next
                 preview.ShowDialog()
             End Using
         End Sub
