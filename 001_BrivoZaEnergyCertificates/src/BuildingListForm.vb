@@ -51,6 +51,8 @@ Public Class BuildingListForm
             _isResetting = False
             Call OnBuildingsChange()
         End If
+        ' Mono repaints the caption of an MDI child without a control box only when its border is set.
+        Me.FormBorderStyle = Me.FormBorderStyle
     End Sub
 
 #End Region

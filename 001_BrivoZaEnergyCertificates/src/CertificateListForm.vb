@@ -37,6 +37,8 @@ Public Class CertificateListForm
         Else
             Text = String.Format("Certificates: {0}", _buildingSelector.SelectedBuilding.Name)
         End If
+        ' Mono repaints the caption of an MDI child without a control box only when its border is set.
+        FormBorderStyle = FormBorderStyle
 
         ResetCertificateList()
         ResetAdvisoryReportList()
