@@ -67,6 +67,8 @@ Public Class BenchmarkFloorArea
     End Sub
 
     Private Sub cmbAreaMetric_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbAreaMetric.SelectedIndexChanged
-        Me.Validate()
+        ' As in SiteDetails, the choice is written to the benchmark at once: Mono's binding writes a
+        ' SelectedItem neither on change nor on validation, and has no ContainerControl.Validate.
+        cmbAreaMetric.DataBindings.Item("SelectedItem").WriteValue()
     End Sub
 End Class

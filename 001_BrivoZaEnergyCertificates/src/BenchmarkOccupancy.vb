@@ -69,6 +69,9 @@ Public Class BenchmarkOccupancy
     End Sub
 
     Private Sub cmbOccupancy_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbOccupancy.SelectedIndexChanged
-        Me.Validate()
+        ' As in SiteDetails, the choice is written to the benchmark at once. Mono's currency manager
+        ' passes an item's change to the controls only during an edit, so the hours box is refreshed.
+        cmbOccupancy.DataBindings.Item("SelectedItem").WriteValue()
+        bsBenchmark.ResetBindings(False)
     End Sub
 End Class

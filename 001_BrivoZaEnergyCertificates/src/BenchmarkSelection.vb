@@ -233,6 +233,12 @@ Public Class BenchmarkSelection
         End If
     End Sub
 
+    Private Sub cmbMainBenchmark_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles cmbMainBenchmark.SelectionChangeCommitted
+        ' The user's pick is written to the certificate at once, since Mono's binding writes a
+        ' SelectedItem neither on change nor on validation.
+        cmbMainBenchmark.DataBindings.Item("SelectedItem").WriteValue()
+    End Sub
+
 #Region " IDataEntry Implementation "
 
     Public Sub UpdateBindings() Implements IDataEntry.UpdateBindings

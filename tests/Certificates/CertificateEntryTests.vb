@@ -7,8 +7,9 @@ Imports BrivoZa.EnergyCertificates.DataAccess
 Imports BrivoZa.EnergyCertificates.UI
 
 ''' <summary>
-''' J14, J15, J19, J21 and J17 on a private copy of the stand-in database that the program uses as its
-''' own: the entry form, the list form, the meter-data dialog and the preview, driven as the user drives them.
+''' J13, J14, J15, J19, J21 and J17 on a private copy of the stand-in database that the program uses as its
+''' own: the entry form and its screens, the list form, the meter-data dialog and the preview, driven as the
+''' user drives them.
 ''' </summary>
 <Collection("Windows Forms")>
 Public Class CertificateEntryTests
@@ -86,6 +87,21 @@ Public Class CertificateEntryTests
 
     Private Sub SelectOnlyCertificate(list As CertificateListForm)
         DirectCast(list.Controls.Find("ucListOfCertificates", True).Single(), ListOfCertificates).ResetCertificateList(_database.Dao, _building, _cip)
+    End Sub
+
+    <Fact>
+    Public Sub TheAreaMetricPickedOnTheFloorAreasScreenIsStored()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        certificate.Benchmarks(0).AreaMetric = String.Empty
+        Using form As New Form(), screen As New FloorAreaEntry()
+            form.Controls.Add(screen)
+            form.Show()
+            screen.Certificate = certificate
+            DirectCast(screen.Controls.Find("ucFloorArea1", True).Single().Controls.Find("cmbAreaMetric", True).Single(), ComboBox).SelectedItem = "Net lettable area (NLA)"
+
+            Assert.Equal("Net lettable area (NLA)", certificate.Benchmarks(0).AreaMetric)
+            Assert.Equal(ValidationState.Success, screen.PerformValidation(False, False))
+        End Using
     End Sub
 
     <Fact>
