@@ -62,6 +62,9 @@ Public Class SiteDetails
         Me.cmbReason.DisplayMember = "DisplayText"
         Me.cmbReason.ValueMember = "Value"
         Me.cmbReason.DataSource = ComboBoxItem.GetEnumMembers(GetType(CreatedReason))
+        ' A new certificate's reason, None, is not in the list. Mono writes the empty selection back,
+        ' and as None rather than DBNull it can be stored.
+        Me.cmbReason.DataBindings.Item("SelectedValue").DataSourceNullValue = CreatedReason.None
 
     End Sub
 #End Region

@@ -105,6 +105,21 @@ Public Class CertificateEntryTests
     End Sub
 
     <Fact>
+    Public Sub ANewCertificatesSiteDetailsKeepItsOneHeatingFuel()
+        Dim certificate As New CertificateData(True) With {.CentralInformationPointDAO = _cip}
+        Using form As New Form(), screen As New SiteDetails()
+            form.Controls.Add(screen)
+            form.Show()
+            screen.Certificate = certificate
+            DirectCast(screen.Controls.Find("cmbHeatingFuel", True).Single(), ComboBox).SelectedItem = "Natural Gas"
+            ' Shown again, as Next and the menu do.
+            screen.Certificate = certificate
+        End Using
+
+        Assert.Equal({"Natural Gas"}, certificate.Consumptions.Where(Function(f) f.IsHeating).Select(Function(f) f.FuelName))
+    End Sub
+
+    <Fact>
     Public Sub MeterReadingsAreOfferedWithTheBestYearTickedAndReplaceOrMergeIntoTheFuel()
         Dim certificate As CertificateData = StandInCip.OfficeCertificate()
         Dim gas As New ImportedData() With {.DataSet = _database.Dao.DataSets.LoadDataSets(_building.Id).Single(Function(d) d.Utility = "Gas")}
