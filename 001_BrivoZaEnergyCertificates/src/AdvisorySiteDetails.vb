@@ -75,9 +75,9 @@ Public Class AdvisorySiteDetails
         ImportAddressDetailsFromLandmark()
     End Sub
     Private Sub ImportAddressDetailsFromLandmark()
-        ' Item returns the site's own error text for "UPRN". Any non-empty text means the
-        ' reference failed validation, so no lookup is attempted.
-        If (Not String.IsNullOrEmpty(CType(_report.Site, System.ComponentModel.IDataErrorInfo).Item("UPRN"))) Then
+        ' Item returns the site's own error text for "PropertyReferenceNumber". A blank reference
+        ' or any non-empty text means the reference failed validation, so no lookup is attempted.
+        If (String.IsNullOrWhiteSpace(_report.Site.PropertyReferenceNumber) OrElse Not String.IsNullOrEmpty(CType(_report.Site, System.ComponentModel.IDataErrorInfo).Item("PropertyReferenceNumber"))) Then
             MessageBox.Show("A valid UPRN must be entered.", "Invalid UPRN", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         End If

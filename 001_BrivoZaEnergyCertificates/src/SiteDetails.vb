@@ -224,9 +224,9 @@ Public Class SiteDetails
     End Sub
 
     Private Sub ImportAddressDetailsFromLandmark()
-        ' A non-empty IDataErrorInfo message for "UPRN" means the reference is invalid, so no
-        ' lookup is made.
-        If Not String.IsNullOrEmpty(CType(_certificate.Site, System.ComponentModel.IDataErrorInfo).Item("UPRN")) Then
+        ' A blank property reference number, or a non-empty IDataErrorInfo message for it, means
+        ' the reference is invalid, so no lookup is made.
+        If String.IsNullOrWhiteSpace(_certificate.Site.PropertyReferenceNumber) OrElse Not String.IsNullOrEmpty(CType(_certificate.Site, System.ComponentModel.IDataErrorInfo).Item("PropertyReferenceNumber")) Then
             MessageBox.Show("A valid UPRN must be entered.", "Invalid UPRN", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
 
