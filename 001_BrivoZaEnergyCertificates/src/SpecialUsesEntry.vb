@@ -54,6 +54,9 @@ Public Class SpecialUsesEntry
         Me._isUpdating = True
 
         Dim benchmark As Benchmark = _certificate.Benchmarks(_benchmarkIndex)
+        ' Mono lets a control take its parent's binding context without telling its children, so
+        ' the area box could be left unbound (showing and storing nothing). It is given it here.
+        Me.txtArea.BindingContext = Me.BindingContext
         Me.bsBenchmark.DataSource = benchmark
         Me.grpSpecialUses.Text = String.Format("Separable Energy - {0}", benchmark.Name)
 
