@@ -603,6 +603,9 @@ Public Class SelectConsumptions
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' Set again now that the caption has its text: Mono sized this window without a control box
+        ' while the text was empty, leaving out the caption, which hid Ok and Cancel.
+        Me.ClientSize = Me.ClientSize
 
         'Initialising.
         _isInitialising = True
