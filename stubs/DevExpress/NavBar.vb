@@ -165,7 +165,7 @@ Namespace DevExpress.XtraNavBar
         Inherits Control
         Implements ISupportInitialize
 
-        Private Const RowHeight As Integer = 40
+        Private Const MaxRowHeight As Integer = 40
         Private _activeGroup As NavBarGroup
 
         Public ReadOnly Property Groups As New List(Of NavBarGroup)
@@ -179,6 +179,7 @@ Namespace DevExpress.XtraNavBar
 
         Public Sub New()
             DoubleBuffered = True
+            ResizeRedraw = True
         End Sub
 
         Public Property ActiveGroup As NavBarGroup
@@ -208,10 +209,15 @@ Namespace DevExpress.XtraNavBar
             Return links
         End Function
 
+        ''' <summary>The height of a link's row: at most 40 pixels, less where the links would not all fit.</summary>
+        Private Function RowHeight(links As Integer) As Integer
+            Return Math.Max(1, Math.Min(MaxRowHeight, Height \ Math.Max(1, links)))
+        End Function
+
         ''' <summary>The link drawn at a point of the control, or Nothing.</summary>
         Friend Function LinkAt(pt As Point) As NavBarItemLink
             Dim links As List(Of NavBarItemLink) = VisibleLinks()
-            Dim row As Integer = pt.Y \ RowHeight
+            Dim row As Integer = pt.Y \ RowHeight(links.Count)
             If pt.Y < 0 OrElse row >= links.Count Then Return Nothing
             Return links(row)
         End Function
@@ -220,14 +226,16 @@ Namespace DevExpress.XtraNavBar
             MyBase.OnPaint(e)
             Dim images As ImageCollection = TryCast(SmallImages, ImageCollection)
             Dim y As Integer = 0
-            For Each link As NavBarItemLink In VisibleLinks()
+            Dim links As List(Of NavBarItemLink) = VisibleLinks()
+            Dim linkHeight As Integer = RowHeight(links.Count)
+            For Each link As NavBarItemLink In links
                 Dim item As NavBarItem = link.Item
                 Dim image As Image = Nothing
                 If images IsNot Nothing Then image = images.GetImage(item.SmallImageIndex)
-                If image IsNot Nothing Then e.Graphics.DrawImage(image, 4, y + (RowHeight - 16) \ 2, 16, 16)
+                If image IsNot Nothing Then e.Graphics.DrawImage(image, 4, y + (linkHeight - 16) \ 2, 16, 16)
                 Dim color As Color = If(item.Enabled, ForeColor, SystemColors.GrayText)
-                TextRenderer.DrawText(e.Graphics, item.Caption, Font, New Rectangle(24, y, Width - 26, RowHeight), color, TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak)
-                y += RowHeight
+                TextRenderer.DrawText(e.Graphics, item.Caption, Font, New Rectangle(24, y, Width - 26, linkHeight), color, TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak)
+                y += linkHeight
             Next
         End Sub
 
