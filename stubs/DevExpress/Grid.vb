@@ -506,6 +506,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     tableColumn.SortMode = DataGridViewColumnSortMode.NotSortable
                     tableColumn.Tag = column
                     If TypeOf column.ColumnEdit Is RepositoryItemMemoEdit Then tableColumn.DefaultCellStyle.WrapMode = DataGridViewTriState.True
+                    If OptionsView.ColumnAutoWidth Then
+                        tableColumn.FillWeight = tableColumn.Width
+                        tableColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                    End If
                     _table.Columns.Add(tableColumn)
                 Next
             Finally
@@ -544,9 +548,24 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     _syncing = False
                 End Try
             End If
+            FitRowHeights()
             _table.Invalidate()
             ShowFocus()
             CheckFocusedRowChanged()
+        End Sub
+
+        ''' <summary>With RowAutoHeight, grows each row to the wrapped text of its memo cells (the table does not measure wrapped text).</summary>
+        Private Sub FitRowHeights()
+            If Not OptionsView.RowAutoHeight Then Return
+            For Each row As DataGridViewRow In _table.Rows
+                Dim height As Integer = _table.RowTemplate.Height
+                For Each cell As DataGridViewCell In row.Cells
+                    If cell.OwningColumn.DefaultCellStyle.WrapMode <> DataGridViewTriState.True Then Continue For
+                    Dim text As Size = TextRenderer.MeasureText(CStr(cell.FormattedValue), _table.Font, New Size(cell.OwningColumn.Width - 4, 0), TextFormatFlags.WordBreak)
+                    height = Math.Max(height, text.Height + 6)
+                Next
+                row.Height = height
+            Next
         End Sub
 
         Private Sub Source_ListChanged(sender As Object, e As ListChangedEventArgs)
@@ -775,6 +794,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             _building = True
             CType(e.Column.Tag, GridColumn).Width = e.Column.Width
             _building = False
+            FitRowHeights()
         End Sub
 
         Private Sub Table_Leave(sender As Object, e As EventArgs)
