@@ -4,6 +4,12 @@ Option Explicit On
 Imports BrivoZa.EnergyCertificates.DataAccess
 Public Class AboutForm
 
+  Public Sub New()
+    InitializeComponent()
+    ' Set again now that the caption has its text, as in SelectConsumptions.
+    Me.ClientSize = Me.ClientSize
+  End Sub
+
   Private Sub publicfrmAbout_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
     Me.lblVersion.Text = "Version: " & My.Application.Info.Version.ToString(2)

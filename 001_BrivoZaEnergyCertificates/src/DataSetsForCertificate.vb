@@ -7,6 +7,12 @@ Imports DevExpress.XtraGrid.Views.Base
 
 Public Class DataSetsForCertificate
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
     ''' <summary>
     ''' Values are read by position, so these members must stay in the same order as the columns
     ''' added in InitialiseDisplayTable. The last one reads the "ImportedData" column even though

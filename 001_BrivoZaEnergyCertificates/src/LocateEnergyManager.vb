@@ -3,6 +3,12 @@ Imports BrivoZa.EnergyCertificates.DataAccess
 
 Public Class LocateEnergyManager
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
 #Region " Event Handlers "
 
     ''' <summary>

@@ -4,6 +4,12 @@
 ''' </summary>
 Public Class LodgementProgressForm
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
 #Region " Properties "
 
     Private _service As IAccreditationSchemeService

@@ -16,6 +16,8 @@ Public Class OfflineProgressForm
 
     Public Sub New()
         InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
     End Sub
 
     Public Property Database() As OfflineDatabase

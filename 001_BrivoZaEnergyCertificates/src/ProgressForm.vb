@@ -1,5 +1,11 @@
 Public Class ProgressForm
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
     Private _writer As VerifiedDocumentWriter
 
     Public Property Writer As VerifiedDocumentWriter

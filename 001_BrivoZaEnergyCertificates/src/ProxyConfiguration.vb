@@ -1,5 +1,11 @@
 Public Class ProxyConfiguration
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
     Private Sub ProxyConfiguration_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         LoadSettings()

@@ -34,6 +34,8 @@ Public Class SelectCertificateFromList
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
 
     End Sub
 

@@ -3,6 +3,12 @@
 ''' </summary>
 Public Class StromaConfigurationForm
 
+    Public Sub New()
+        InitializeComponent()
+        ' Set again now that the caption has its text, as in SelectConsumptions.
+        Me.ClientSize = Me.ClientSize
+    End Sub
+
 #Region " Properties "
 
     Private _configuration As StromaConfiguration
