@@ -225,5 +225,8 @@ Public Class AssessorDetails
     ''' </summary>
     Private Sub mtbAssessorNumber_Validating(sender As Object, e As ComponentModel.CancelEventArgs) Handles mtbAssessorNumber.Validating
         Me.UpdateAssessorDetails()
+        ' Mono passes an item's change to the controls only during an edit, so the accrediting body
+        ' is shown here.
+        Me.bsAssessor.ResetBindings(False)
     End Sub
 End Class
