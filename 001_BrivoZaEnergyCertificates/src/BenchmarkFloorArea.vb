@@ -70,5 +70,12 @@ Public Class BenchmarkFloorArea
         ' As in SiteDetails, the choice is written to the benchmark at once: Mono's binding writes a
         ' SelectedItem neither on change nor on validation, and has no ContainerControl.Validate.
         cmbAreaMetric.DataBindings.Item("SelectedItem").WriteValue()
+        bsBenchmark.ResetBindings(False)
+    End Sub
+
+    Private Sub txtFloorArea_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles txtFloorArea.Validated
+        ' Mono passes an item's change to the controls only during an edit, so the usable area is
+        ' refreshed here and after a metric is picked.
+        bsBenchmark.ResetBindings(False)
     End Sub
 End Class
