@@ -167,5 +167,8 @@ Class FuelDataEntry
     If String.IsNullOrEmpty(txtConsumption.Text) Then
       MessageBox.Show("A numeric value must be entered.", "Enter Value", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End If
+    ' Mono passes an item's change to the controls only during an edit, so this raises
+    ' CurrentItemChanged, which rechecks the row's error.
+    bsFuel.ResetBindings(False)
   End Sub
 End Class

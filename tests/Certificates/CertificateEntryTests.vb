@@ -105,6 +105,42 @@ Public Class CertificateEntryTests
     End Sub
 
     <Fact>
+    Public Sub WhatTheScreensWorkOutFromATypedValueShowsOnceTheBoxIsLeft()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        ' Policy dates a picker can show: the entry form's KeepUnsetDates is not on a plain form.
+        certificate.Assessor.PolicyEffectiveDate = Today
+        certificate.Assessor.PolicyExpiryDate = Today
+        Using form As New Form(), assessor As New AssessorDetails() With {.Certificate = certificate}, areas As New FloorAreaEntry(), separable As New SpecialUsesEntry() With {.Certificate = certificate}
+            form.Controls.AddRange(New Control() {assessor, areas, separable})
+            assessor.UpdateBindings()
+            form.Show()
+            areas.Certificate = certificate
+            separable.UpdateBindings()
+            Dim floorArea As Control = areas.Controls.Find("ucFloorArea1", True).Single()
+            Dim electricity As Control = separable.Controls.Find("ucElectricity", True).Single()
+            DirectCast(separable.Controls.Find("chkHasSeperable", True).Single(), CheckBox).Checked = True
+            DirectCast(electricity.Controls.Find("chkHasFuel", True).Single(), CheckBox).Checked = True
+
+            TypeAndLeave(assessor, "mtbAssessorNumber", "STRO123456")
+            TypeAndLeave(floorArea, "txtFloorArea", "500")
+            TypeAndLeave(electricity, "txtConsumption", "3200")
+
+            Dim errors As ErrorProvider = electricity.GetType().GetProperty("epFuelErrors", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(electricity)
+            Assert.Equal({"Stroma Certification Ltd", "500", ""},
+                         {assessor.Controls.Find("txtAccreditationBody", True).Single().Text, CDbl(floorArea.Controls.Find("txtTotalFloorArea", True).Single().Text).ToString(),
+                          errors.GetError(electricity.Controls.Find("chkIsEstimate", True).Single())})
+        End Using
+    End Sub
+
+    ''' <summary>Types into the box and moves on, as Tab or a click elsewhere does.</summary>
+    Private Shared Sub TypeAndLeave(screen As Control, box As String, text As String)
+        Dim typed As Control = screen.Controls.Find(box, True).Single()
+        typed.Focus()
+        typed.Text = text
+        screen.SelectNextControl(typed, True, True, True, True)
+    End Sub
+
+    <Fact>
     Public Sub ANewCertificatesSiteDetailsKeepItsOneHeatingFuel()
         Dim certificate As New CertificateData(True) With {.CentralInformationPointDAO = _cip}
         Using form As New Form(), screen As New SiteDetails()
