@@ -132,6 +132,22 @@ Public Class CertificateEntryTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ConsumptionDataShowsTheImportedPeriodOnceGetDataCloses()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        certificate.HeatingFuel.PeriodEnd = #12/30/2025#
+        Using form As New Form(), screen As New ConsumptionDataEntry()
+            form.Controls.Add(screen)
+            form.Show()
+            screen.Certificate = certificate
+            ' The end that Get Data's FuelData.Replace stores, then shown again as btnImport_Click does.
+            certificate.HeatingFuel.PeriodEnd = #12/31/2025#
+            screen.UpdateBindings()
+            Dim gas As Control = screen.Controls.Find("ucGas", True).Single()
+            Assert.Equal(#1/1/2026#, DirectCast(gas.Controls.Find("dtpEndDate", True).Single(), DateTimePicker).Value)
+        End Using
+    End Sub
+
     ''' <summary>Types into the box and moves on, as Tab or a click elsewhere does.</summary>
     Private Shared Sub TypeAndLeave(screen As Control, box As String, text As String)
         Dim typed As Control = screen.Controls.Find(box, True).Single()
