@@ -103,7 +103,12 @@ Public Class AdvisoryReportEntry
         grpMain.Text = _section.Name
 
         'Clear existing controls
+        Dim oldControls(fpBody.Controls.Count - 1) As Control
+        fpBody.Controls.CopyTo(oldControls, 0)
         fpBody.Controls.Clear()
+        For Each oldControl As Control In oldControls
+            oldControl.Dispose()
+        Next
 
         ' Controls are added in section order, which is also their order in the flow layout.
         For Each question In _section.Questions
@@ -204,7 +209,7 @@ Public Class AdvisoryReportEntry
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub AdvisoryReportEntry_ControlRemoved(sender As Object, e As ControlEventArgs) Handles Me.ControlRemoved
+    Private Sub AdvisoryReportEntry_ControlRemoved(sender As Object, e As ControlEventArgs) Handles fpBody.ControlRemoved
         If TypeOf e.Control Is IQuestion Then
             Dim question As IQuestion = e.Control
 
