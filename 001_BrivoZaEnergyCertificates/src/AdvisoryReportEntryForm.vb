@@ -54,6 +54,7 @@ Public Class AdvisoryReportEntryForm
         _currentScreen = _entryScreens(0)
 
         ShowEntryScreen(_currentScreen)
+        PopulateSavedAnswers()
         ' This enables sections that are marked enabled by default or that are turned on by
         ' answers the record already holds.
         ResetSectionVisibility()
