@@ -163,7 +163,7 @@ Public Class AdvisorySummaryScreen
     _report.IssueDate = Date.Today
     _report.NominatedDate = Date.Today
 
-    Dim fileBox As FolderBrowserDialog = New FolderBrowserDialog()
+    Using fileBox As FolderBrowserDialog = New FolderBrowserDialog()
     fileBox.SelectedPath = My.Settings.VerifiedOutputPath
     fileBox.Description = "Select the path to save the verified files to:"
     If fileBox.ShowDialog() = DialogResult.OK Then
@@ -196,6 +196,7 @@ Public Class AdvisorySummaryScreen
         progress.Writer = writer
         ' The dialog is modal, so the writer has finished before its results are read below.
         progress.ShowDialog()
+        progress.Dispose()
 
         Dim rrn As String
         If generateJointFile Then
@@ -236,6 +237,7 @@ Public Class AdvisorySummaryScreen
                         "Please contact BrivoZa support.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
       End Try
     End If
+    End Using
 
     'In case this report was transitional, force the change in status
     UpdateTransitionalText()
@@ -310,6 +312,7 @@ Public Class AdvisorySummaryScreen
     uploadForm.Service = service
     uploadForm.FileXml = xmlDoc
     uploadForm.ShowDialog()
+    uploadForm.Dispose()
   End Sub
 
   ''' <summary>
