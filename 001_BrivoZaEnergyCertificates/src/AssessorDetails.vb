@@ -145,11 +145,10 @@ Public Class AssessorDetails
     Public Sub UpdateBindings() Implements IDataEntry.UpdateBindings, IReportDataEntry.UpdateBindings
         If Not Me._standardReport Is Nothing Then
             Me._assessor = Me._standardReport.Assessor
+            Me.ShowAppropriateDisclosuresControl()
         Else
             Me._assessor = Nothing
         End If
-
-        Me.ShowAppropriateDisclosuresControl()
 
         ' Set after the disclosure control is chosen; Nothing leaves the fields unbound.
         Me.bsAssessor.DataSource = Me._assessor
