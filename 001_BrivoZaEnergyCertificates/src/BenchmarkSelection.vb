@@ -169,7 +169,7 @@ Public Class BenchmarkSelection
                 Next
                 For i As Integer = 0 To _certificate.Benchmarks.Count - 1
                     Dim certBenchmark As Benchmark = _certificate.Benchmarks(i)
-                    If certBenchmark.Name = e.Node.Parent.Text Then
+                    If String.Compare(certBenchmark.Name, e.Node.Parent.Text, True) = 0 Then
                         'This is the correct benchmark
                         If subcategories.Count > 1 Then
                             subcategories.Remove(e.Node.Text)
@@ -194,7 +194,7 @@ Public Class BenchmarkSelection
                 Dim certBenchmark As Benchmark = Nothing
                 'If the parent node is already in the collection, find and add this subcategory to that node
                 For Each iteration In _certificate.Benchmarks
-                    If iteration.Name = e.Node.Parent.Text Then
+                    If String.Compare(iteration.Name, e.Node.Parent.Text, True) = 0 Then
                         certBenchmark = iteration
                         Exit For
                     End If
