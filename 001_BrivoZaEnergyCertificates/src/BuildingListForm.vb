@@ -39,16 +39,20 @@ Public Class BuildingListForm
 
         ucBuildings.ClearList()
 
-        ' With no site, the list is only cleared and no SelectedBuildingChanged is raised.
+        ' With no site, the list is only cleared and SelectedBuildingChanged is raised once.
         If _siteSelector Is Nothing OrElse _siteSelector.SelectedSite Is Nothing Then
             Me.Text = "Buildings"
             _isResetting = False
+            Call OnBuildingsChange()
         Else
             Me.Text = String.Format("Buildings: {0}", _siteSelector.SelectedSite.Name)
-            ucBuildings.ResetList(dbView, _siteSelector.SelectedSite.Id)
-            ' The flag is cleared before raising, so later selection changes in the control pass
-            ' through again.
-            _isResetting = False
+            Try
+                ucBuildings.ResetList(dbView, _siteSelector.SelectedSite.Id)
+            Finally
+                ' The flag is cleared before raising, so later selection changes in the control pass
+                ' through again.
+                _isResetting = False
+            End Try
             Call OnBuildingsChange()
         End If
         ' Mono repaints the caption of an MDI child without a control box only when its border is set.
