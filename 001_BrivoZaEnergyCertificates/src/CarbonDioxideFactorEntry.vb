@@ -25,8 +25,8 @@ Public Class CarbonDioxideFactorEntry
         If (_certificate.ProduceAssetOnlyCertificate) Then Return ValidationState.Success
 
         If Not _districtHeatingFuel Is Nothing Then
-            ' Only a factor of exactly zero fails.
-            If (_districtHeatingFuel.CO2Factor = 0) Then
+            ' A factor of zero or less fails.
+            If (_districtHeatingFuel.CO2Factor <= 0) Then
                 epErrors.SetError(txtDistrictHeatingFactor, "The CO2 factor must be a positive number.")
                 validationState = ValidationState.Failure
 
@@ -37,7 +37,7 @@ Public Class CarbonDioxideFactorEntry
         End If
 
         If Not _districtCoolingFuel Is Nothing Then
-            If (_districtCoolingFuel.CO2Factor = 0) Then
+            If (_districtCoolingFuel.CO2Factor <= 0) Then
                 epErrors.SetError(txtDistrictCoolingFactor, "The CO2 factor must be a positive number.")
                 validationState = ValidationState.Failure
             Else
@@ -46,7 +46,7 @@ Public Class CarbonDioxideFactorEntry
         End If
 
         If Not _otherFuel Is Nothing Then
-            If (_otherFuel.CO2Factor = 0) Then
+            If (_otherFuel.CO2Factor <= 0) Then
                 epErrors.SetError(txtOtherFactor, "The CO2 factor must be a positive number.")
                 validationState = ValidationState.Failure
             Else
@@ -85,6 +85,10 @@ Public Class CarbonDioxideFactorEntry
         lblOtherFactor.Enabled = False
         txtOtherFactor.Enabled = False
         txtOtherFactor.Text = String.Empty
+
+        _districtHeatingFuel = Nothing
+        _districtCoolingFuel = Nothing
+        _otherFuel = Nothing
 
         For Each fuel As FuelData In _certificate.Consumptions
 
