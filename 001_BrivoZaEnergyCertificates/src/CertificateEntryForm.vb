@@ -68,6 +68,7 @@ Public Class CertificateEntryForm
         ' sections back to -1, so they do not count toward the certificate state.
         Me.PerformFullValidation()
         Me.ResetSectionVisibility()
+        Me.UpdateSummaryScreenStatus()
 
         Me._currentScreen = Me._entryScreens.Item(0)
         Me.ShowEntryScreen(Me._currentScreen)
