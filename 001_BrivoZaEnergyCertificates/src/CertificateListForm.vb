@@ -397,12 +397,14 @@ Public Class CertificateListForm
             Dim seperables As New List(Of String)
             For Each b As BusinessObjects.DECs.Benchmark In cert.Benchmarks
                 Dim temp As New List(Of String)
+                Dim seenFuels As New List(Of String)
                 For Each consumption As BusinessObjects.DECs.FuelData In b.SeperableConsumptions
                     ' Zero consumptions are skipped, and only the first entry for each fuel name
                     ' is kept within a benchmark. The filter tests Consumption, but the figure
                     ' shown is electricity plus thermal, e.g. "Office: 500 kWh Gas, 200 kWh
                     ' Electricity".
-                    If consumption.Consumption <> 0 And Not temp.Contains(consumption.FuelName) Then
+                    If consumption.Consumption <> 0 And Not seenFuels.Contains(consumption.FuelName) Then
+                        seenFuels.Add(consumption.FuelName)
                         temp.Add(String.Format("{0:f0} kWh {1}", consumption.ElectricityConsumption + consumption.ThermalConsumption, consumption.FuelName))
                     End If
                 Next
