@@ -37,6 +37,7 @@ Public Class ComboBoxQuestion
         ' For example, number 3 and text "Fuel used" show as "3: Fuel used".
         lblQuestion.Text = $"{_question.Number}: {_question.Text}"
 
+        cmbAnswers.DataSource = Nothing
         cmbAnswers.Items.Clear()
         cmbAnswers.DataSource = _question.Answers
         cmbAnswers.DisplayMember = "Text"
