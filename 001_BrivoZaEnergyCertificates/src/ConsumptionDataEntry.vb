@@ -114,8 +114,6 @@ Public Class ConsumptionDataEntry
 
         bsCertificate.DataSource = _certificate
 
-        UpdateElectricityEntryBoxes()
-
 
         'Configure the bindings
         Dim l As Hashtable = GetFuelLookup()
@@ -163,6 +161,8 @@ Public Class ConsumptionDataEntry
         ResetMeasuredState()
 
         _isUpdating = False
+
+        UpdateElectricityEntryBoxes()
 
     End Sub
 
@@ -243,7 +243,7 @@ Public Class ConsumptionDataEntry
 
         ucElectricity.DisplayName = "Electricity"
 
-        If _certificate.HeatingFuel.FuelName = "Electricity" Then
+        If _certificate.HeatingFuel IsNot Nothing AndAlso _certificate.HeatingFuel.FuelName = "Electricity" Then
             ' 0 means not separately measured: the heating fuel fills the single electricity row
             ' and the heating row is cleared.
             If CInt(cmbHeatingElectricity.SelectedValue) = 0 Then
@@ -387,6 +387,7 @@ Public Class ConsumptionDataEntry
         If d.ShowDialog() = System.Windows.Forms.DialogResult.No Then
             cancelMove = True
         End If
+        d.Dispose()
 
         If _certificate.ProhibitProduction Then
             Return ValidationState.Failure
@@ -418,5 +419,6 @@ Public Class ConsumptionDataEntry
             'The data was imported. Update the display
             UpdateBindings()
         End If
+        i.Dispose()
     End Sub
 End Class
