@@ -131,13 +131,14 @@ Public Class DataSetsForCertificate
         ' This is the same instance stored in the row, so changes made by SelectConsumptions show
         ' up when UpdateRow re-reads it.
         Dim importData As ImportedData = CType(row(TableColumn.ImportData), ImportedData)
-        Dim dlg As New SelectConsumptions
-        dlg.ImportedData = importData
-        dlg.Certificate = _certificate
-        If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            UpdateRow(importData, row)
-            UpdateAddUpdateButton()
-        End If
+        Using dlg As New SelectConsumptions
+            dlg.ImportedData = importData
+            dlg.Certificate = _certificate
+            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                UpdateRow(importData, row)
+                UpdateAddUpdateButton()
+            End If
+        End Using
     End Sub
 
     Private Sub RemoveConsumptions()
@@ -146,6 +147,9 @@ Public Class DataSetsForCertificate
         Dim handle As Integer = GridView1.GetSelectedRows()(0)
         Dim row As DataRow = GridView1.GetDataRow(handle)
         Dim importData As ImportedData = CType(row(TableColumn.ImportData), ImportedData)
+        Dim dataSetItem As DataSet = importData.DataSet
+        importData = New ImportedData
+        importData.DataSet = dataSetItem
         importData.DataItems.Clear()
         UpdateRow(importData, row)
         UpdateAddUpdateButton()
@@ -178,6 +182,7 @@ Public Class DataSetsForCertificate
         Next
 
 
+        Dim replacedFuels As New List(Of FuelData)
         For Each utilityName As String In utilities
             'Get the list of included values for this utility
             Dim nextBatch As New List(Of ImportedData)
@@ -196,7 +201,7 @@ Public Class DataSetsForCertificate
             ' accounts are then added. For example, with three Gas accounts the first replaces and
             ' the next two merge.
             If nextBatch.Count > 1 Then
-                fuel.Replace(nextBatch(0))
+                If replacedFuels.Contains(fuel) Then fuel.Merge(nextBatch(0)) Else fuel.Replace(nextBatch(0))
                 _certificate.ImportedData.Add(nextBatch(0))
                 For i As Integer = 1 To nextBatch.Count - 1
                     fuel.Merge(nextBatch(i))
@@ -205,9 +210,10 @@ Public Class DataSetsForCertificate
                 Dim summary As String = "Data has been merged for {0} accounts. The consumptions have been corrected to the 365 day assessment period before being summed."
                 MessageBox.Show(String.Format(summary, utilityName), "Merge", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
-                fuel.Replace(nextBatch(0))
+                If replacedFuels.Contains(fuel) Then fuel.Merge(nextBatch(0)) Else fuel.Replace(nextBatch(0))
                 _certificate.ImportedData.Add(nextBatch(0))
             End If
+            replacedFuels.Add(fuel)
         Next
 
         DialogResult = Windows.Forms.DialogResult.OK
