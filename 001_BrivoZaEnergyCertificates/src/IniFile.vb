@@ -165,7 +165,7 @@ Public Class IniFile
             ' When the key is missing, defaultString is copied into the buffer instead.
             charactersCopied = NativeMethods.GetPrivateProfileString(section, value, defaultString, buffer, bufferCapacity, fileName)
 
-            If charactersCopied = buffer.Capacity Then
+            If charactersCopied >= bufferCapacity - 1 Then
                 bufferCapacity = bufferCapacity * 2
             Else
                 Exit Do
