@@ -235,7 +235,7 @@ Public Class LodgementFileImporter
     ''' <summary>
     ''' If there is no Insurance-Details section, the assessor is recorded as uninsured instead
     ''' of rejecting the file. When the section is present, all five fields are required. Dates
-    ''' and the limit are parsed with the current culture.
+    ''' are parsed with the current culture and the limit with the invariant culture.
     ''' </summary>
     Private Sub LoadAssessorInsuranceDetails()
         If _nodeInsuranceDetails Is Nothing Then
@@ -249,7 +249,7 @@ Public Class LodgementFileImporter
             .PolicyNumber = GetNodeText("CEPC:Policy-No", _nodeInsuranceDetails)
             .PolicyEffectiveDate = Date.Parse(GetNodeText("CEPC:Effective-Date", _nodeInsuranceDetails))
             .PolicyExpiryDate = Date.Parse(GetNodeText("CEPC:Expiry-Date", _nodeInsuranceDetails))
-            .PolicyLimit = Double.Parse(GetNodeText("CEPC:PI-Limit", _nodeInsuranceDetails))
+            .PolicyLimit = Double.Parse(GetNodeText("CEPC:PI-Limit", _nodeInsuranceDetails), System.Globalization.CultureInfo.InvariantCulture)
         End With
     End Sub
 
@@ -389,7 +389,7 @@ Public Class LodgementFileImporter
             savedBenchmark.Subcategories.AddRange(subCats)
         End If
         ' GET OTHER DATA AFTER CIP IS SORTED
-        benchmark.FloorArea = Double.Parse(GetNodeText("NULLNS:Floor-Area", benchmarkNode))
+        benchmark.FloorArea = Double.Parse(GetNodeText("NULLNS:Floor-Area", benchmarkNode), System.Globalization.CultureInfo.InvariantCulture)
         benchmark.AreaMetric = GetNodeText("NULLNS:Area-Metric", benchmarkNode)
         ' For asset-only certificates the benchmark stops at floor area and metric. This also
         ' skips the TUFA and occupancy updates below, even for a newly created CIP benchmark.
@@ -399,7 +399,7 @@ Public Class LodgementFileImporter
         ' ArgumentException instead of ImportParseException.
         benchmark.OccupancyType = GetOccupancyType(occupancyText)
         If NodeExists("NULLNS:Total-Equivalent", benchmarkNode) Then
-            benchmark.Occupancy = Double.Parse(GetNodeText("NULLNS:Total-Equivalent", benchmarkNode))
+            benchmark.Occupancy = Double.Parse(GetNodeText("NULLNS:Total-Equivalent", benchmarkNode), System.Globalization.CultureInfo.InvariantCulture)
         End If
         ' DETERMINE SEPARABLE AREA MODE.
         If NodeExists("NULLNS:Special-Uses-Area", benchmarkNode) Then
@@ -407,7 +407,7 @@ Public Class LodgementFileImporter
             Dim specialUsesArea As Double
             ' When TryParse fails it leaves specialUsesArea at 0, so unparseable text sets no
             ' separable area and does not trigger the special-use assignment below.
-            If Double.TryParse(specialUsesText, specialUsesArea) AndAlso specialUsesArea > 0 Then
+            If Double.TryParse(specialUsesText, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, specialUsesArea) AndAlso specialUsesArea > 0 Then
                 benchmark.SeperableFloorArea = specialUsesArea
             End If
             If Not benchmark.CIPBenchmark.CanHaveSpecialUses And specialUsesArea > 0 Then
@@ -421,7 +421,7 @@ Public Class LodgementFileImporter
             ' text counts as a different metric and makes TUFA required.
             If savedBenchmark.PrimaryFloorAreaMetric <> benchmark.AreaMetric Then
                 savedBenchmark.SecondaryFloorAreaMetric = benchmark.AreaMetric
-                Dim secondaryFloorArea As Double = Double.Parse(GetNodeText("NULLNS:TUFA", benchmarkNode))
+                Dim secondaryFloorArea As Double = Double.Parse(GetNodeText("NULLNS:TUFA", benchmarkNode), System.Globalization.CultureInfo.InvariantCulture)
                 ' The multiplier is TUFA divided by floor area; for example, TUFA 850 over a
                 ' floor area of 1000 gives 0.85. When the floor area is zero the multiplier is
                 ' left unset, so no infinite or NaN value is stored.
@@ -531,7 +531,7 @@ Public Class LodgementFileImporter
 
             ' The period end goes through ParsePeriodEndDate, so it depends on the version
             ' already set.
-            fuel.Consumption = Double.Parse(GetNodeText("NULLNS:Consumption", xmlFuel))
+            fuel.Consumption = Double.Parse(GetNodeText("NULLNS:Consumption", xmlFuel), System.Globalization.CultureInfo.InvariantCulture)
             fuel.PeriodStart = Date.Parse(GetNodeText("NULLNS:Start-Date", xmlFuel))
             fuel.PeriodEnd = ParsePeriodEndDate(Date.Parse(GetNodeText("NULLNS:End-Date", xmlFuel)))
 
@@ -607,7 +607,7 @@ Public Class LodgementFileImporter
         ' The index must name a loaded benchmark. If it does not, the dictionary lookup throws
         ' KeyNotFoundException.
         _benchMarks(index.ToString).SeperableConsumptions.Add(fuel)
-        fuel.Consumption = Double.Parse(GetNodeText("NULLNS:Consumption", item))
+        fuel.Consumption = Double.Parse(GetNodeText("NULLNS:Consumption", item), System.Globalization.CultureInfo.InvariantCulture)
         fuel.PeriodStart = Date.Parse(GetNodeText("NULLNS:Start-Date", item))
         fuel.PeriodEnd = ParsePeriodEndDate(Date.Parse(GetNodeText("NULLNS:End-Date", item)))
     End Sub
@@ -637,7 +637,7 @@ Public Class LodgementFileImporter
         Dim xPath As String = String.Format("NULLNS:{0}-Conversion", fuelCode)
         ' A missing conversion element gives a factor of 0.0 instead of rejecting the file.
         If Not NodeExists(xPath, energyRootNode) Then Return 0.0
-        Return Double.Parse(GetNodeText(xPath, energyRootNode))
+        Return Double.Parse(GetNodeText(xPath, energyRootNode), System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Function GetOtherFuelName(ByVal energyRootNode As XmlNode) As String
@@ -663,7 +663,7 @@ Public Class LodgementFileImporter
         _certificate.RenewableEnergySources.Add(source)
         source.PeriodStart = Date.Parse(GetNodeText("NULLNS:Start-Date", node))
         source.PeriodEnd = ParsePeriodEndDate(Date.Parse(GetNodeText("NULLNS:End-Date", node)))
-        source.GeneratedkWh = Double.Parse(GetNodeText("NULLNS:Generation", node))
+        source.GeneratedkWh = Double.Parse(GetNodeText("NULLNS:Generation", node), System.Globalization.CultureInfo.InvariantCulture)
 
         Dim sourceType As String = GetNodeText("NULLNS:Name", node)
         Dim prefix As String = String.Empty
@@ -744,10 +744,10 @@ Public Class LodgementFileImporter
                     ' Once the date is accepted, Energy-Rating, Electricity-CO2 and
                     ' Heating-CO2 are required. Renewables-CO2 is optional.
                     cert.OperationalRating = Integer.Parse(GetNodeText("NULLNS:Energy-Rating", nodeYearData))
-                    cert.TotalCO2Electrical = Double.Parse(GetNodeText("NULLNS:Electricity-CO2", nodeYearData))
-                    cert.TotalCO2Heating = Double.Parse(GetNodeText("NULLNS:Heating-CO2", nodeYearData))
+                    cert.TotalCO2Electrical = Double.Parse(GetNodeText("NULLNS:Electricity-CO2", nodeYearData), System.Globalization.CultureInfo.InvariantCulture)
+                    cert.TotalCO2Heating = Double.Parse(GetNodeText("NULLNS:Heating-CO2", nodeYearData), System.Globalization.CultureInfo.InvariantCulture)
                     If NodeExists("NULLNS:Renewables-CO2", nodeYearData) Then
-                        cert.LZCSavings = Double.Parse(GetNodeText("NULLNS:Renewables-CO2", nodeYearData))
+                        cert.LZCSavings = Double.Parse(GetNodeText("NULLNS:Renewables-CO2", nodeYearData), System.Globalization.CultureInfo.InvariantCulture)
                     End If
                 End If
             End If
@@ -795,7 +795,7 @@ Public Class LodgementFileImporter
         If Not _certificate.AirConditioningInspection.IsTotalOutputKnown = BusinessObjects.DECs.YesNoAnswer.No Then
             _certificate.AirConditioningInspection.IsTotalOutputKnown = BusinessObjects.DECs.YesNoAnswer.Yes
 
-            _certificate.AirConditioningInspection.TotalKnownOutput = Double.Parse(GetNodeText("NULLNS:AC-kW-Rating", acOutputRow))
+            _certificate.AirConditioningInspection.TotalKnownOutput = Double.Parse(GetNodeText("NULLNS:AC-kW-Rating", acOutputRow), System.Globalization.CultureInfo.InvariantCulture)
         End If
         Dim acCommissioned As String = GetNodeText("NULLNS:AC-Inspection-Commissioned", nodeAirCon)
         _certificate.AirConditioningInspection.InspectionState = GetAirConSurveyState(acCommissioned)
@@ -840,7 +840,7 @@ Public Class LodgementFileImporter
         If Not NodeExists("NULLNS:Floor-Area", ufaItem) Then Return
         Dim ufa As New BusinessObjects.DECs.UnconditionedFloorArea()
         ufa.Name = GetNodeText("NULLNS:Name", ufaItem)
-        ufa.Area = Double.Parse(GetNodeText("NULLNS:Floor-Area", ufaItem))
+        ufa.Area = Double.Parse(GetNodeText("NULLNS:Floor-Area", ufaItem), System.Globalization.CultureInfo.InvariantCulture)
         ' An entry is dropped only when both the name is empty and the area is zero. A
         ' nameless entry with a non-zero area is kept.
         If String.IsNullOrEmpty(ufa.Name) And ufa.Area = 0.0 Then Return
@@ -879,15 +879,15 @@ Public Class LodgementFileImporter
 
     ''' <summary>
     ''' Never throws on a missing or unparseable value; returns 0.0 instead. Parsing uses the
-    ''' current culture.
+    ''' invariant culture.
     ''' </summary>
     Private Function GetDoubleFromNode(ByVal nodeName As String, ByVal parentNode As XmlNode) As Double
-        If Not NodeExists(nodeName, parentNode) Then
+        If parentNode Is Nothing OrElse Not NodeExists(nodeName, parentNode) Then
             Return 0.0
         End If
 
         Dim value As Double = 0.0
-        If Not Double.TryParse(GetNodeText(nodeName, parentNode), value) Then
+        If Not Double.TryParse(GetNodeText(nodeName, parentNode), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, value) Then
             Return 0.0
         End If
 
