@@ -57,7 +57,9 @@ Public Class LodgementProgressForm
     End Sub
 
     Private Sub bgwLodge_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwLodge.RunWorkerCompleted
-        If _result.Success Then
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, "Lodgement Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf _result.Success Then
             MessageBox.Show("File successfully lodged.", "Lodgement Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show(_result.ErrorMessage, "Lodgement Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
