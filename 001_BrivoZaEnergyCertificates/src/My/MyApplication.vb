@@ -130,6 +130,7 @@ Namespace My
 #End Region
 
 		Private Sub MyApplication_UnhandledException(sender As Object, e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
+			MessageBox.Show("An unexpected error occurred." & vbCrLf & vbCrLf & e.Exception.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			e.ExitApplication = False
 		End Sub
 
