@@ -54,12 +54,14 @@ Public Class PreviousCertificateControl
 #Region "Event Members"
 
     Private Sub btnSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        Dim x As New SelectCertificateFromList
-        ' The control must sit on a CertificateEntryForm; on any other parent form this cast
-        ' throws.
-        x.BuildingId = CType(ParentForm, CertificateEntryForm).BuildingId
-        If x.ShowDialog() <> DialogResult.OK Then Return
-        Dim certRecord As BusinessObjects.CertificateRecord = x.SelectedCertificate
+        Dim certRecord As BusinessObjects.CertificateRecord
+        Using x As New SelectCertificateFromList
+            ' The control must sit on a CertificateEntryForm; on any other parent form this cast
+            ' throws.
+            x.BuildingId = CType(ParentForm, CertificateEntryForm).BuildingId
+            If x.ShowDialog() <> DialogResult.OK Then Return
+            certRecord = x.SelectedCertificate
+        End Using
         If certRecord Is Nothing Then
             MessageBox.Show("No certificate selected.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
