@@ -42,9 +42,9 @@ Public Class PreviousDataEntry
         _certificate.ProduceAssetOnlyCertificate = _certificate.PreviousData.HasEPC And chkAssetOnly.Checked
 
         Dim valid As Boolean
-        ' Or, unlike OrElse, evaluates all three, so each validation runs and shows its own
+        ' And, unlike AndAlso, evaluates all three, so each validation runs and shows its own
         ' errors.
-        valid = ucPrevious1.PerformValidation Or ucPrevious2.PerformValidation Or (_certificate.PreviousData.Validate)
+        valid = ucPrevious1.PerformValidation And ucPrevious2.PerformValidation And (_certificate.PreviousData.Validate)
         epPreviousDataErrors.UpdateBinding()
 
         If valid Then

@@ -40,6 +40,20 @@ Public Class RenewalTests
     End Sub
 
     <Fact>
+    Public Sub AnAssetRatingOutOfRangeKeepsThePreviousDataScreenFromPassing()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        certificate.PreviousData.HasEPC = True
+        certificate.PreviousData.AssetRating = 1000
+        ' A date the pickers can show, as the entry form's KeepUnsetDates keeps one.
+        certificate.NominatedDate = Today
+        Using form As New System.Windows.Forms.Form(), screen As New PreviousDataEntry() With {.Certificate = certificate}
+            form.Controls.Add(screen)
+            form.Show()
+            Assert.Equal(ValidationState.Failure, screen.PerformValidation(False, False))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ASummaryFileGivesThePreviousCertificatesFigures()
         Dim document As New XmlDocument()
         document.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Certificates", "Summary.xml"))
