@@ -95,15 +95,16 @@ Public Class RenewablesEntry
             End If
         End If
 
-        Dim dialog As New RenewableDataQualityWarnings
-        dialog.FuelCollection = _certificate.RenewableEnergySources
-        dialog.ShowNonCriticalErrors = True
-        dialog.ShowGRatingWarning = False ' Should not apply to OnsiteRenewables
-        ' Only a No answer sets cancelMove; any other result leaves it as passed in. Warning is
-        ' returned either way.
-        If dialog.ShowDialog() = DialogResult.No Then
-            cancelMove = True
-        End If
+        Using dialog As New RenewableDataQualityWarnings
+            dialog.FuelCollection = _certificate.RenewableEnergySources
+            dialog.ShowNonCriticalErrors = True
+            dialog.ShowGRatingWarning = False ' Should not apply to OnsiteRenewables
+            ' Only a No answer sets cancelMove; any other result leaves it as passed in. Warning is
+            ' returned either way.
+            If dialog.ShowDialog() = DialogResult.No Then
+                cancelMove = True
+            End If
+        End Using
         Return ValidationState.Warning
     End Function
 
