@@ -3,15 +3,17 @@
 ''' </summary>
 Public Class ReportReferenceNumberGenerator
 
+    Private Shared ReadOnly generator As New Random()
+
     Public Function GenerateNumber(ByVal nominatedDate As Date, ByVal isAdvisoryReport As Boolean) As String
 
         Dim numberDigits(0 To 19) As Integer
-        Dim generator As New Random()
-
-        For index As Integer = 0 To 11
-            'Generates 12 random digits
-            numberDigits(index) = generator.Next(0, 9)
-        Next index
+        SyncLock generator
+            For index As Integer = 0 To 11
+                'Generates 12 random digits
+                numberDigits(index) = generator.Next(0, 10)
+            Next index
+        End SyncLock
 
         'Gets the last 6 digits of the date as 1 digit of the ISO format (YYYY-MM-DD)
         Dim dateDigits As String = nominatedDate.ToString("yyMMdd")
