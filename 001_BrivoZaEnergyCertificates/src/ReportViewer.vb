@@ -162,7 +162,7 @@ Public Class ReportViewer
         SetUpPrintLink()
         _printSys.PageSettings.Landscape = _printPaperOrientation = Orientation.Landscape
         _gridPrintLink.CreateDocument()
-        _printSys.ExportToXls(fileName, New XlsExportOptions(CType(-1, DevExpress.XtraPrinting.TextExportMode), False))
+        _printSys.ExportToXls(fileName, New XlsExportOptions(DevExpress.XtraPrinting.TextExportMode.Value, False))
         ExcelRun(fileName)
     End Sub
     Public Sub ExcelRun(ByVal fileName As String)
@@ -244,7 +244,10 @@ Public Class ReportViewer
     End Sub
     Private Sub SetTopMargin()
         ' fontHeight = Round(8.25 * 1.5) + 3 = 12 + 3 = 15.
-        Dim fontHeight As Integer = CType(Math.Round((New System.Drawing.Font(FontFamily.GenericSansSerif, 8.25, FontStyle.Regular, GraphicsUnit.Point).Size * 1.5)) + 3, Integer)
+        Dim fontHeight As Integer
+        Using sizeFont As New System.Drawing.Font(FontFamily.GenericSansSerif, 8.25, FontStyle.Regular, GraphicsUnit.Point)
+            fontHeight = CType(Math.Round((sizeFont.Size * 1.5)) + 3, Integer)
+        End Using
         Dim topMargin As Integer
         Dim lineCount As Integer
         If _gridPrintLink Is Nothing Then Exit Sub
