@@ -198,7 +198,7 @@ Public Class SiteDetails
                 Return ValidationState.Success
             End If
         Else
-            Dim cwf As New DataQualityWarnings
+            Using cwf As New DataQualityWarnings
             ' Default certificates are allowed only below version 4.
             cwf.AllowDefaultCertificates = _certificate.Version < 4
             cwf.FuelCollection = _certificate.Consumptions
@@ -208,6 +208,7 @@ Public Class SiteDetails
             If cwf.ShowDialog = Windows.Forms.DialogResult.No Then
                 cancelMove = True
             End If
+            End Using
             Return ValidationState.Warning
         End If
     End Function
