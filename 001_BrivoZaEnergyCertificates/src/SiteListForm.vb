@@ -51,11 +51,13 @@ Public Class SiteListForm
     ' Handles the form closing event
     Private Sub SiteListForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
-        ' Save the window location in settings
-        My.Settings.SiteWindowLocation = Me.Location
+        If Me.WindowState <> FormWindowState.Minimized Then
+            ' Save the window location in settings
+            My.Settings.SiteWindowLocation = Me.Location
 
-        ' Save the window size in settings
-        My.Settings.SiteWindowClientSize = Me.ClientSize
+            ' Save the window size in settings
+            My.Settings.SiteWindowClientSize = Me.ClientSize
+        End If
 
         ' Save the settings
         My.Settings.Save()
