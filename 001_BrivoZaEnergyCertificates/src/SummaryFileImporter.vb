@@ -35,13 +35,14 @@ Public Class SummaryFileImporter
 
         Dim summary As New SummaryFileData()
 
-        ' Values are parsed with the current culture. Text that does not parse throws a
+        ' The date and rating are parsed with the current culture and the CO2 totals with the
+        ' invariant culture. Text that does not parse throws a
         ' FormatException, not an ImportParseException.
         summary.NominatedDate = Date.Parse(GetNodeText("NULLNS:Nominated-Date", thisAssessmentNode))
         summary.OperationalRating = Int32.Parse(GetNodeText("NULLNS:Energy-Rating", thisAssessmentNode))
-        summary.TotalTCO2Electrical = Double.Parse(GetNodeText("NULLNS:Electricity-CO2", thisAssessmentNode))
-        summary.TotalTCO2Thermal = Double.Parse(GetNodeText("NULLNS:Heating-CO2", thisAssessmentNode))
-        summary.TotalTCO2OSR = Double.Parse(GetNodeText("NULLNS:Renewables-CO2", thisAssessmentNode))
+        summary.TotalTCO2Electrical = Double.Parse(GetNodeText("NULLNS:Electricity-CO2", thisAssessmentNode), System.Globalization.CultureInfo.InvariantCulture)
+        summary.TotalTCO2Thermal = Double.Parse(GetNodeText("NULLNS:Heating-CO2", thisAssessmentNode), System.Globalization.CultureInfo.InvariantCulture)
+        summary.TotalTCO2OSR = Double.Parse(GetNodeText("NULLNS:Renewables-CO2", thisAssessmentNode), System.Globalization.CultureInfo.InvariantCulture)
 
         Return summary
     End Function
