@@ -38,6 +38,8 @@ Partial Public Class SummaryScreen
         ' stay in the order of the enum (English, then Welsh).
         Me.cmbLanguage.SelectedIndex = CInt(Me._certificate.Language)
 
+        Me._certificate.DegreeDays.Update()
+
         Dim calculations = Me._certificate.GetCertificateCalculations()
 
         Me._status = CType(Me.ParentForm, CertificateEntryForm).CertificateValidationState
@@ -46,8 +48,6 @@ Partial Public Class SummaryScreen
         ' binding.
         Me.lblOperationalRatingValue.Text = String.Empty
         Me.lblOperationalGradeValue.Text = String.Empty
-
-        Me._certificate.DegreeDays.Update()
 
         If Me._status = ValidationState.Failure Then
             Me.lblMessage.Text = "One or more errors exist on the certificate that must be resolved."
@@ -236,6 +236,7 @@ Partial Public Class SummaryScreen
                 ' The dialog blocks until the writer finishes. Writer failures arrive through
                 ' ErrorMessage, not as exceptions.
                 progress.ShowDialog()
+                progress.Dispose()
 
                 Dim rrn As String
                 If jointLodgement Then
@@ -342,6 +343,7 @@ Partial Public Class SummaryScreen
         progress.Service = service
         progress.FileXml = document
         progress.ShowDialog()
+        progress.Dispose()
     End Sub
 
     Private Sub btnUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnlock.Click
