@@ -98,6 +98,7 @@ Public Class PreviewDocument
     End Sub
 
     Private Sub ppDocument_StartPageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ppDocument.StartPageChanged
+        _currentPage = ppDocument.StartPage + 1
         UpdateLabel()
     End Sub
 End Class
