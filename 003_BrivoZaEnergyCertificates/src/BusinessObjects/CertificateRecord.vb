@@ -245,7 +245,7 @@ Public Class CertificateRecord
     ''' <summary>
     ''' Older records store CO2 values per fuel, and the presence of CO2Anthracite marks that
     ''' layout. Totals are appended to the in-memory XML only. Every listed element must exist and
-    ''' parse with the current culture, otherwise an exception is thrown. For example, NaturalGas 10
+    ''' parse as an XML double, otherwise an exception is thrown. For example, NaturalGas 10
     ''' and Oil 5 with the other fuels at 0 gives TotalCO2Heating 15.
     ''' </summary>
     Private Sub UpdatePreviousCertificate(ByVal xmlNode As XmlNode)
@@ -255,25 +255,25 @@ Public Class CertificateRecord
         If xmlNode.SelectSingleNode("CO2Anthracite") IsNot Nothing Then
 
             Dim totalElectricity As Double
-            totalElectricity += Double.Parse(xmlNode.SelectSingleNode("CO2Electricity").InnerText)
+            totalElectricity += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Electricity").InnerText)
 
             Dim totalHeating As Double
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2NaturalGas").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2LPG").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Biogas").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Oil").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Coal").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Anthracite").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2SmokelessFuel").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Biomass").InnerText)
-            totalHeating += Double.Parse(xmlNode.SelectSingleNode("CO2Other").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2NaturalGas").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2LPG").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Biogas").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Oil").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Coal").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Anthracite").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2SmokelessFuel").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Biomass").InnerText)
+            totalHeating += XmlConvert.ToDouble(xmlNode.SelectSingleNode("CO2Other").InnerText)
 
             Dim totalCO2ElectricityNode As XmlNode = xmlNode.OwnerDocument.CreateNode(XmlNodeType.Element, "TotalCO2Electrical", Nothing)
-            totalCO2ElectricityNode.InnerText = totalElectricity.ToString
+            totalCO2ElectricityNode.InnerText = XmlConvert.ToString(totalElectricity)
             xmlNode.AppendChild(totalCO2ElectricityNode)
 
             Dim totalCO2HeatingNode As XmlNode = xmlNode.OwnerDocument.CreateNode(XmlNodeType.Element, "TotalCO2Heating", Nothing)
-            totalCO2HeatingNode.InnerText = totalHeating.ToString
+            totalCO2HeatingNode.InnerText = XmlConvert.ToString(totalHeating)
             xmlNode.AppendChild(totalCO2HeatingNode)
 
         End If
