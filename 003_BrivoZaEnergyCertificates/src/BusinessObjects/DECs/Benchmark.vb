@@ -123,6 +123,7 @@ Public Class Benchmark
             End If
             ValidateOccupancyType()
             OnPropertyChanged("OccupancyType")
+            If value = "Standard" Then OnPropertyChanged("Occupancy")
             ' CanEnterTotalHours is derived from the occupancy type, so bound controls must be
             ' told it may have changed.
             OnPropertyChanged("CanEnterTotalHours")
