@@ -205,8 +205,13 @@ Public Class CertificateCalculator
             ' The assessment area already excludes separable floor area, matching the separable
             ' consumption removed from the numerator.
             Dim total As Double = _technicalTableCalculations.TotalAreaForDECAssessment
-            _certificateCalculations.TotalThermalDensity = Math.Round((_technicalTableCalculations.TotalThermal - _totalThermalSeperable) / total, 2)
-            _certificateCalculations.TotalElectricalDensity = Math.Round((_technicalTableCalculations.TotalElectrical - _totalElectricalSeperable) / total, 2)
+            If total = 0 Then
+                _certificateCalculations.TotalThermalDensity = 0
+                _certificateCalculations.TotalElectricalDensity = 0
+            Else
+                _certificateCalculations.TotalThermalDensity = Math.Round((_technicalTableCalculations.TotalThermal - _totalThermalSeperable) / total, 2)
+                _certificateCalculations.TotalElectricalDensity = Math.Round((_technicalTableCalculations.TotalElectrical - _totalElectricalSeperable) / total, 2)
+            End If
         End If
     End Sub
 
@@ -237,7 +242,7 @@ Public Class CertificateCalculator
     Private Sub CalculateCarbonDioxideTotals()
         CalculateConsumptionCO2()
         CalculateSeperableCO2()
-        _totalTCO2ThermalRelevant = Math.Round(_certificateCalculations.TotalTCO2Thermal + _totalTCO2ThermalSeperable, 2)
+        _totalTCO2ThermalRelevant = Math.Round(_certificateCalculations.TotalTCO2Thermal - _totalTCO2ThermalSeperable, 2)
         _totalTCO2ElectricalRelevant = Math.Round(_certificateCalculations.TotalTCO2Electrical - _totalTCO2ElectricalSeperable, 2)
 
 
@@ -324,7 +329,11 @@ Public Class CertificateCalculator
             Dim area As Double = _technicalTableCalculations.TotalAreaForDECAssessment
             ' This uses the raw per-fuel CO2 values, not the tonne totals, so it stays in the same
             ' unit as CompositeBenchmarkCO2Total, which it is compared with in CalculateRating.
-            _technicalTableCalculations.TotalCO2Density = Math.Round(total / area, 2)
+            If area = 0 Then
+                _technicalTableCalculations.TotalCO2Density = 0
+            Else
+                _technicalTableCalculations.TotalCO2Density = Math.Round(total / area, 2)
+            End If
 
         End If
     End Sub
