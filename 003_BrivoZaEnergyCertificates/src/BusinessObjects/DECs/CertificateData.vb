@@ -845,7 +845,9 @@ Namespace BusinessObjects.DECs
 
         Private Sub ValidateNominatedDate()
             'Add error stating that date cannot be more than 3 months after end of assessment period
-            If Me._nominatedDate > Me.AssessmentEndDate.AddMonths(3) Then
+            If HeatingFuel Is Nothing Then
+                SetError("NominatedDate", String.Empty)
+            ElseIf Me._nominatedDate > Me.AssessmentEndDate.AddMonths(3) Then
                 SetError("NominatedDate", "Nominated Date should not be more than 3 months after the end of the Assessment Period")
             ElseIf Me._nominatedDate < Me.AssessmentEndDate Then
                 SetError("NominatedDate", "Nominated Date should be after the end of the Assessment Period")
@@ -859,7 +861,7 @@ Namespace BusinessObjects.DECs
             'Add error stating that date cannot be after today.
             If Me._inspectionDate > Date.Today Then
                 SetError("InspectionDate", "Inspection Date should not be in the future")
-            ElseIf Me._inspectionDate < Me.AssessmentEndDate Then
+            ElseIf HeatingFuel IsNot Nothing AndAlso Me._inspectionDate < Me.AssessmentEndDate Then
                 SetError("InspectionDate", "Inspection Date should be after the end of the Assessment Period")
             Else
                 SetError("InspectionDate", String.Empty)
