@@ -95,10 +95,15 @@ Namespace BusinessObjects.DECs
 		   ByVal endDate As Date) As Double
 			' The total is the part of the start month from the start day onward, plus the part of
 			' the end month up to the end day, plus every whole month in between. Months missing
-			' from values add nothing.
+			' from values add nothing. When both dates fall in the same month, only the days from
+			' the start day to the end day of that month are counted.
 			Dim startMonthDegreeDays As Double = CalculateStartMonthDegreeDays(startDate, values)
 			Dim endMonthDegreeDays As Double = CalculateEndMonthDegreeDays(endDate, values)
 			Dim allOtherMonthsDegreeDays As Double = CalculateAllOtherDegreeDays(startDate, endDate, values)
+			If startDate.Year = endDate.Year AndAlso startDate.Month = endDate.Month Then
+				Return startMonthDegreeDays + endMonthDegreeDays - _
+				 CalculateStartMonthDegreeDays(New Date(startDate.Year, startDate.Month, 1), values)
+			End If
 			Return startMonthDegreeDays + endMonthDegreeDays + allOtherMonthsDegreeDays
 		End Function
 
