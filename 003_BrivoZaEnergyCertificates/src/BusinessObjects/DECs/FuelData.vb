@@ -283,7 +283,7 @@ Public Class FuelData
 
                         'other electricity for lighting + cooling etc.
 
-                        Return Math.Round(((_consumption - totalThermal) * 365 / days), 2)
+                        Return Math.Round((_consumption * 365 / days) - totalThermal, 2)
 
                     End If
 
@@ -642,7 +642,8 @@ Public Class FuelData
     Private Sub ValidatePeriod()
 
 
-        _warnings.Remove("PeriodEnd")
+        _warnings.Remove("CriticalPeriod")
+        _warnings.Remove("NonCriticalPeriod")
 
         If String.IsNullOrEmpty(_fuelName) Then
             Return
@@ -687,7 +688,7 @@ Public Class FuelData
 
         _warnings.Remove("PeriodEnd")
 
-        If String.IsNullOrEmpty(_fuelName) Then
+        If String.IsNullOrEmpty(_fuelName) OrElse _parent.HeatingFuel Is Nothing Then
             Return
         End If
 
@@ -753,7 +754,7 @@ Public Class FuelData
 
         Dim degreedata As Dictionary(Of String, Double) = _parent.CentralInformationPointDAO.LoadDegreeDays(postCode)
 
-        Dim currentDate As Date = PeriodStart
+        Dim currentDate As Date = New Date(PeriodStart.Year, PeriodStart.Month, 1)
 
         While (currentDate <= PeriodEnd)
             'Check if the degree data is available
