@@ -130,6 +130,7 @@ Public Class RenewableEnergySource
                 Return CorrectedConsumption * electricityFuel.CarbonIntensity
             ElseIf _energyType = RenewableEnergyTypes.Heating Then
                 ' Use actual heating fuel carbon intensity, CED fuel efficiency of 0.8 (typical of gas boiler)
+                If _parent.HeatingFuel Is Nothing Then Return 0
                 Return CorrectedConsumption * _parent.HeatingFuel.CO2Factor / 0.8
             ElseIf _energyType = RenewableEnergyTypes.HeatingHeatPump Then
                 ' Use natural gas carbon intensity, CED fuel efficiency of 0.8 (typical of gas boiler)
@@ -175,6 +176,7 @@ Public Class RenewableEnergySource
     Private Sub ValidateSynchronisation()
 
         _warnings.Remove("CriticalSynchronisation")
+        If _parent.HeatingFuel Is Nothing Then Return
 
         ' This first value is the absolute limit before critical validation is violated
         Dim maxDeviation As Integer = 31
