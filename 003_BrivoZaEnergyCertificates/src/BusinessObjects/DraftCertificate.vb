@@ -64,6 +64,7 @@ Namespace BusinessObjects
 
             'Create a Graphics object in order to edit the template
             Dim graph As Graphics = Graphics.FromImage(_image)
+            Try
 
             'Set Graphics quality preferences
             graph.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
@@ -97,9 +98,11 @@ Namespace BusinessObjects
                 OutputCO2Block(graph)
             End If
 
-            ' Only the Graphics is released here. _image keeps the drawn certificate for SavePdf
-            ' and printing until Dispose.
-            graph.Dispose()
+            Finally
+                ' Only the Graphics is released here. _image keeps the drawn certificate for SavePdf
+                ' and printing until Dispose.
+                graph.Dispose()
+            End Try
 
         End Sub
 
@@ -169,6 +172,7 @@ Namespace BusinessObjects
             'Setup the font that will be used for the first line
             Dim occupierFont As New Font("Arial", 38, FontStyle.Regular, GraphicsUnit.Point)
             graph.DrawString(_certificate.Site.Occupier, occupierFont, Brushes.Black, 202, 548)
+            occupierFont.Dispose()
 
             'Setup the font that will be used for the address
             Dim addressFont As New Font("Arial", 38, FontStyle.Bold, GraphicsUnit.Point)
@@ -183,6 +187,7 @@ Namespace BusinessObjects
             lastEndPos = OutputAddressLine(graph, addressFont, _certificate.Site.Address3, lastEndPos)
             lastEndPos = OutputAddressLine(graph, addressFont, _certificate.Site.Address4, lastEndPos)
             lastEndPos = OutputAddressLine(graph, addressFont, _certificate.Site.Postcode, lastEndPos)
+            addressFont.Dispose()
 
             'Setup the font that will be used for the Report Reference Number
             If Not String.IsNullOrEmpty(_reportReferenceNumber) Then
@@ -190,6 +195,7 @@ Namespace BusinessObjects
                 ' The reference number is drawn only when one is supplied, in a larger 52 pt font
                 ' at the top right.
                 graph.DrawString(_reportReferenceNumber, rrnFont, Brushes.Black, 2530, 645)
+                rrnFont.Dispose()
             End If
 
         End Sub
@@ -247,6 +253,7 @@ Namespace BusinessObjects
             Else
                 graph.DrawString("N/A", addressFont, Brushes.Black, 515, 4371)
             End If
+            addressFont.Dispose()
 
         End Sub
 
@@ -278,6 +285,7 @@ Namespace BusinessObjects
 
             'Output the electrical renewable percentage
             graph.DrawString(String.Format("{0:f1}%", _calculations.TotalRenewableElectricityPercentage), tableFont, Brushes.Black, column2Position, tableLine3)
+            tableFont.Dispose()
 
         End Sub
 
@@ -303,6 +311,7 @@ Namespace BusinessObjects
             ' exactly one year inclusive.
             graph.DrawString(_certificate.NominatedDate.AddYears(1).AddDays(-1).ToString("dd-MM-yyyy"), adminFont, Brushes.Black, elementPosition, 4623)
             graph.DrawString(_certificate.Assessor.Disclosures, adminFont, Brushes.Black, elementPosition, 4683)
+            adminFont.Dispose()
 
         End Sub
 
@@ -313,6 +322,7 @@ Namespace BusinessObjects
             graph.DrawString("This is a Display Energy Certificate as defined in SI 2007/991 as amended", warningFont, Brushes.Black, 1585, 4010)
             graph.DrawString("Recommendations for improving the energy efficiency of the building are", warningFont, Brushes.Black, 1585, 4750)
             graph.DrawString("contained in the accompanying Advisory Report.", warningFont, Brushes.Black, 1585, 4810)
+            warningFont.Dispose()
 
         End Sub
 
@@ -347,10 +357,15 @@ Namespace BusinessObjects
 
             ' A thinner pen than the 10 px backdrop border, so the outline does not swallow the
             ' filled digits.
+            borderPen.Dispose()
             borderPen = New Pen(Color.Black, 3)
 
             'Draw the outline around the text (GDI is the only way to draw this outline at the moment)
             graph.DrawPath(borderPen, drawPath)
+            borderPen.Dispose()
+            ratingBgrBrush.Dispose()
+            ratingFont.Dispose()
+            drawPath.Dispose()
 
         End Sub
 
@@ -479,6 +494,7 @@ Namespace BusinessObjects
                 DrawGraphBar(graph, _certificate.PreviousData.Certificate2.OperationalRating, 3528)
                 graph.DrawString(_certificate.PreviousData.Certificate2.NominatedDate.ToString("MM-yyyy"), addressFont, Brushes.Black, 2300, 3566)
             End If
+            addressFont.Dispose()
 
         End Sub
 
@@ -507,9 +523,15 @@ Namespace BusinessObjects
             Dim textPoint As New Point(2518 + 45, yOrigin + 33)
             ' The number is filled white with a black outline so it reads on every band colour,
             ' including past the end of a short bar.
-            drawPath.AddString(thisRating.ToString(), New FontFamily("Arial"), 1, 53, textPoint, StringFormat.GenericTypographic)
+            Dim arialFamily As New FontFamily("Arial")
+            drawPath.AddString(thisRating.ToString(), arialFamily, 1, 53, textPoint, StringFormat.GenericTypographic)
             graph.FillPath(ratingBrush, drawPath)
             graph.DrawPath(barPen, drawPath)
+            arialFamily.Dispose()
+            drawPath.Dispose()
+            ratingBrush.Dispose()
+            barPen.Dispose()
+            barBrush.Dispose()
         End Sub
 
         Private Sub OutputCO2Block(ByVal graph As Graphics)
@@ -525,6 +547,7 @@ Namespace BusinessObjects
             ' scaleMax 90 gives 90, 60 and 30. CInt rounds halves to even.
             graph.DrawString(CInt(scaleMax * 2 / 3).ToString(), keyFont, Brushes.Black, 2352, 2004)
             graph.DrawString(CInt(scaleMax * 1 / 3).ToString(), keyFont, Brushes.Black, 2352, 2229)
+            keyFont.Dispose()
 
             'Add CO2 data for this certificate
             Dim heatingCO2 As Integer = CInt(_calculations.TotalTCO2Thermal)
@@ -560,6 +583,7 @@ Namespace BusinessObjects
 
                 graph.DrawString(_certificate.PreviousData.Certificate2.NominatedDate.ToString("MM-yyyy"), addressFont, Brushes.Black, 2444, 2650)
             End If
+            addressFont.Dispose()
 
         End Sub
 
@@ -613,12 +637,14 @@ Namespace BusinessObjects
             Dim lzcRectangle As New Rectangle(xOrigin, yOrigin + 4, 186, lzcHeight)
             Dim lzcBrush As Brush = New SolidBrush(Color.FromArgb(156, 157, 159))
             graph.FillRectangle(lzcBrush, lzcRectangle)
+            lzcBrush.Dispose()
 
             'Work out the heating data
             Dim heatingHeight As Integer = CInt((heatingCO2 / scaleMax) * 669)
             Dim heatingRectangle As New Rectangle(xOrigin, yOrigin - heatingHeight, 186, heatingHeight)
             Dim heatingBrush As Brush = New SolidBrush(Color.FromArgb(0, 111, 191))
             graph.FillRectangle(heatingBrush, heatingRectangle)
+            heatingBrush.Dispose()
 
             'Work out the electricity data 
             yOrigin -= heatingHeight
@@ -626,6 +652,7 @@ Namespace BusinessObjects
             Dim electricityRectangle As New Rectangle(xOrigin, yOrigin - electricityHeight, 186, electricityHeight)
             Dim electricityBrush As Brush = New SolidBrush(Color.FromArgb(136, 207, 237))
             graph.FillRectangle(electricityBrush, electricityRectangle)
+            electricityBrush.Dispose()
 
         End Sub
 
