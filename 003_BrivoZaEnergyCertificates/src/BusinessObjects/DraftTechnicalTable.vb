@@ -115,7 +115,7 @@ Namespace BusinessObjects
 		Private Function OutputAddressLine(markup As System.Text.StringBuilder, lineIndex As Integer, lineText As String) As Integer
 
 			If Not String.IsNullOrEmpty(lineText) Then
-				markup.Replace("[ADDRESS_" & lineIndex & "]", lineText)
+				markup.Replace("[ADDRESS_" & lineIndex & "]", lineText.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}").Replace("/", "\/"))
 				Return lineIndex + 1
 			End If
 
