@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports System.Globalization
 Imports System.Collections.ObjectModel
 Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.BusinessObjects.CentralInformationPoint
@@ -99,9 +100,9 @@ Namespace DataAccess
             For Each element As XmlNode In elements
                 Dim cipf As New CIPFuel
                 cipf.Name = element.SelectSingleNode("x:Fuel", nsmgr).InnerText
-                ' Double.Parse uses the current culture, so the decimal separator in the file is
-                ' read according to the machine's settings.
-                cipf.CarbonIntensity = Double.Parse(element.SelectSingleNode("x:Value", nsmgr).InnerText)
+                ' Double.Parse uses the invariant culture, so the decimal separator in the file is
+                ' read the same way whatever the machine's settings.
+                cipf.CarbonIntensity = Double.Parse(element.SelectSingleNode("x:Value", nsmgr).InnerText, CultureInfo.InvariantCulture)
                 result.Add(cipf)
             Next
 
@@ -150,7 +151,7 @@ Namespace DataAccess
                 Dim months As XmlNodeList = heatingYear.SelectNodes("x:Month", nsmgr)
                 For Each month As XmlNode In months
                     Dim monthStr As String = month.Attributes("value").InnerText
-                    Dim dayCount As Double = Double.Parse(month.InnerText)
+                    Dim dayCount As Double = Double.Parse(month.InnerText, CultureInfo.InvariantCulture)
                     ' The key is the year padded to four digits and the month unpadded: year "12",
                     ' month "03" gives "0012-3".
                     Dim key As String = String.Format("{0}-{1}", Int32.Parse(yearStr).ToString("0000"), Int32.Parse(monthStr).ToString)
@@ -180,30 +181,30 @@ Namespace DataAccess
                 b.SecondaryFloorAreaMetric = benchmark.SelectSingleNode("x:ApprovedAlternateMetric", nsmgr).InnerText
                 Dim dfa As XmlNode = benchmark.SelectSingleNode("x:DefaultMultiplier", nsmgr)
                 If dfa IsNot Nothing Then
-                    b.SecondaryFloorAreaMultiplier = Double.Parse(dfa.InnerText)
+                    b.SecondaryFloorAreaMultiplier = Double.Parse(dfa.InnerText, CultureInfo.InvariantCulture)
                 End If
 
                 ' Benchmark can but not necessarily has the hoursPerYear data setup
                 Dim hpy As XmlNode = benchmark.SelectSingleNode("x:BenchmarkHoursPerYear", nsmgr)
                 If hpy IsNot Nothing Then
-                    b.HoursPerYear = Double.Parse(hpy.InnerText)
+                    b.HoursPerYear = Double.Parse(hpy.InnerText, CultureInfo.InvariantCulture)
                 End If
 
                 Dim mh As XmlNode = benchmark.SelectSingleNode("x:MaximumAllowedHoursPerYear", nsmgr)
                 If mh IsNot Nothing Then
-                    b.MaximumHoursPerYear = Double.Parse(mh.InnerText)
+                    b.MaximumHoursPerYear = Double.Parse(mh.InnerText, CultureInfo.InvariantCulture)
                 End If
 
                 b.Category = benchmark.SelectSingleNode("x:Category", nsmgr).InnerText
-                b.TypicalElectricityDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalElectricityEnergyDensity", nsmgr).InnerText)
-                b.TypicalThermalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalFossilThermalEnergyDensity", nsmgr).InnerText)
-                b.TypicalCO2ElectricityDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalElectricityCO2Density", nsmgr).InnerText)
-                b.TypicalCO2ThermalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalFossilThermalCO2Density", nsmgr).InnerText)
-                b.TypicalCO2TotalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalTotalCO2Density", nsmgr).InnerText)
-                b.PercentOfProRatedElectricity = Double.Parse(benchmark.SelectSingleNode("x:PercentOfElectricityBenchmarkProRatedToIndex", nsmgr).InnerText)
-                b.PercentOfProRatedThermal = Double.Parse(benchmark.SelectSingleNode("x:PercentOfFossilThermalBenchmarkProRatedToIndex", nsmgr).InnerText)
-                b.PercentageMaxHoursIncreaseElectricity = Double.Parse(benchmark.SelectSingleNode("x:PercentageIncreaseInElectricityBenchmarkAtMaximumAllowed", nsmgr).InnerText)
-                b.PercentageMaxHoursIncreaseThermal = Double.Parse(benchmark.SelectSingleNode("x:PercentageIncreaseInFossilThermalBenchmarkAtMaximumAllowed", nsmgr).InnerText)
+                b.TypicalElectricityDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalElectricityEnergyDensity", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.TypicalThermalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalFossilThermalEnergyDensity", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.TypicalCO2ElectricityDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalElectricityCO2Density", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.TypicalCO2ThermalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalFossilThermalCO2Density", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.TypicalCO2TotalDensity = Double.Parse(benchmark.SelectSingleNode("x:TypicalTotalCO2Density", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.PercentOfProRatedElectricity = Double.Parse(benchmark.SelectSingleNode("x:PercentOfElectricityBenchmarkProRatedToIndex", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.PercentOfProRatedThermal = Double.Parse(benchmark.SelectSingleNode("x:PercentOfFossilThermalBenchmarkProRatedToIndex", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.PercentageMaxHoursIncreaseElectricity = Double.Parse(benchmark.SelectSingleNode("x:PercentageIncreaseInElectricityBenchmarkAtMaximumAllowed", nsmgr).InnerText, CultureInfo.InvariantCulture)
+                b.PercentageMaxHoursIncreaseThermal = Double.Parse(benchmark.SelectSingleNode("x:PercentageIncreaseInFossilThermalBenchmarkAtMaximumAllowed", nsmgr).InnerText, CultureInfo.InvariantCulture)
                 Dim spc1 As XmlNode = benchmark.SelectSingleNode("x:Special1", nsmgr)
                 If spc1 IsNot Nothing Then
                     b.SpecialUse1 = spc1.InnerText
