@@ -56,14 +56,18 @@ Namespace DataAccess.OleDb
 
             ' Returns Nothing when no row has this Id. If several rows did, only the first would
             ' be read.
-            Dim reader As IDataReader = comm.ExecuteReader()
+            Dim reader As IDataReader = Nothing
             Dim result As AdvisoryReportRecord = Nothing 'The report we're after
-            'Probably only going to have one result.
-            If reader.Read() Then
-                result = ReadAdvisoryReportRecord(reader)
-            End If
-            reader.Close()
-            conn.Close()
+            Try
+                reader = comm.ExecuteReader()
+                'Probably only going to have one result.
+                If reader.Read() Then
+                    result = ReadAdvisoryReportRecord(reader)
+                End If
+            Finally
+                If reader IsNot Nothing Then reader.Close()
+                conn.Close()
+            End Try
             Return (result)
         End Function
 
@@ -179,19 +183,22 @@ Namespace DataAccess.OleDb
         Private Function LoadAdvisoryReportRecords(ByVal conn As IDbConnection, ByVal comm As IDbCommand) As BindingList(Of AdvisoryReportRecord)
             conn.Open()
 
-            Dim reader As IDataReader = comm.ExecuteReader()
+            Dim reader As IDataReader = Nothing
 
             Dim advisoryReportRecords As BindingList(Of AdvisoryReportRecord) = _
               New BindingList(Of AdvisoryReportRecord)
 
             Dim advisoryReportRecord As AdvisoryReportRecord
-            While reader.Read()
-                advisoryReportRecord = ReadAdvisoryReportRecord(reader)
-                advisoryReportRecords.Add(advisoryReportRecord)
-            End While
-
-            reader.Close()
-            conn.Close()
+            Try
+                reader = comm.ExecuteReader()
+                While reader.Read()
+                    advisoryReportRecord = ReadAdvisoryReportRecord(reader)
+                    advisoryReportRecords.Add(advisoryReportRecord)
+                End While
+            Finally
+                If reader IsNot Nothing Then reader.Close()
+                conn.Close()
+            End Try
 
             Return advisoryReportRecords
         End Function
@@ -250,8 +257,11 @@ Namespace DataAccess.OleDb
 
             conn.Open()
 
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             ' Reached only if the update did not throw.
             item.AcceptChanges()
@@ -301,22 +311,24 @@ Namespace DataAccess.OleDb
 
             conn.Open()
 
-            comm.ExecuteNonQuery()
+            Try
+                comm.ExecuteNonQuery()
 
-            If Not preserveId Then
-                'Problem! We need to get the identity of the inserted row.
-                Dim comm2 As IDbCommand = conn.CreateCommand
-                ' @@IDENTITY is scoped to the connection, so it is read on this same open
-                ' connection before Close.
-                comm2.CommandText = "SELECT @@IDENTITY"
-                comm2.CommandType = CommandType.Text
+                If Not preserveId Then
+                    'Problem! We need to get the identity of the inserted row.
+                    Dim comm2 As IDbCommand = conn.CreateCommand
+                    ' @@IDENTITY is scoped to the connection, so it is read on this same open
+                    ' connection before Close.
+                    comm2.CommandText = "SELECT @@IDENTITY"
+                    comm2.CommandType = CommandType.Text
 
-                Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
-                item.Id = result
+                    Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
+                    item.Id = result
 
-            End If
-
-            conn.Close()
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -341,8 +353,11 @@ Namespace DataAccess.OleDb
 
             conn.Open()
 
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
         End Sub
 
