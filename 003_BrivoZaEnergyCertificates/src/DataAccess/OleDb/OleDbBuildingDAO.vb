@@ -151,20 +151,23 @@ Namespace DataAccess.OleDb
         ''' </summary>
         Private Function LoadBuildings(ByVal conn As IDbConnection, ByVal comm As IDbCommand) As BindingList(Of Building)
 
-            conn.Open()
-
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             Dim buildings As BindingList(Of Building) = New BindingList(Of Building)
 
-            Dim building As Building
-            While reader.Read()
-                building = ReadBuilding(reader)
-                buildings.Add(building)
-            End While
-
-            reader.Close()
-            conn.Close()
+            conn.Open()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    Dim building As Building
+                    While reader.Read()
+                        building = ReadBuilding(reader)
+                        buildings.Add(building)
+                    End While
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return buildings
 
@@ -201,9 +204,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Id", item.Id)
 
             conn.Open()
-
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             ' Reached only if ExecuteNonQuery did not throw.
             item.AcceptChanges()
@@ -238,22 +243,23 @@ Namespace DataAccess.OleDb
             AddAllParameters(item, comm)
 
             conn.Open()
+            Try
+                comm.ExecuteNonQuery()
 
-            comm.ExecuteNonQuery()
+                ' @@IDENTITY reports the identity last generated on this connection, so it is read on
+                ' the same open connection straight after the insert and before Close.
+                If Not preserveId Then
+                    Dim comm2 As IDbCommand = conn.CreateCommand
+                    comm2.CommandText = "SELECT @@IDENTITY"
+                    comm2.CommandType = CommandType.Text
 
-            ' @@IDENTITY reports the identity last generated on this connection, so it is read on
-            ' the same open connection straight after the insert and before Close.
-            If Not preserveId Then
-                Dim comm2 As IDbCommand = conn.CreateCommand
-                comm2.CommandText = "SELECT @@IDENTITY"
-                comm2.CommandType = CommandType.Text
+                    Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
+                    item.Id = result
 
-                Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
-                item.Id = result
-
-            End If
-
-            conn.Close()
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -272,9 +278,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Id", id)
 
             conn.Open()
-
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
         End Sub
 
 #End Region
