@@ -98,14 +98,18 @@ Namespace DataAccess.OleDb
 
         Private Function LoadDataItems(ByVal conn As IDbConnection, ByVal comm As IDbCommand, ByVal factor As Double) As BindingList(Of DataItem)
             conn.Open()
-            Dim _reader As IDataReader = comm.ExecuteReader()
-            Dim _items As New BindingList(Of DataItem)
-            While _reader.Read
-                _items.Add(ReadDataItem(_reader, factor))
-            End While
-            _reader.Close()
-            conn.Close()
-            Return _items
+            Try
+                Using _reader As IDataReader = comm.ExecuteReader()
+                    Dim _items As New BindingList(Of DataItem)
+                    While _reader.Read
+                        _items.Add(ReadDataItem(_reader, factor))
+                    End While
+                    _reader.Close()
+                    Return _items
+                End Using
+            Finally
+                conn.Close()
+            End Try
         End Function
 
         Private Shared Function GetStandardSql(ByVal table As DataItemTable) As String
@@ -177,15 +181,19 @@ Namespace DataAccess.OleDb
                 .AddParameter(_comm, "@StartDate", startDate)
                 .AddParameter(_comm, "@EndDate", endDate)
                 _conn.Open()
-                Dim _reader As IDataReader = _comm.ExecuteReader()
-                Dim _items As New BindingList(Of DataItem)
-                While _reader.Read
-                    ' Profile consumption uses the point's combined profile factor, not KWHFactor.
-                    _items.Add(ReadProfileDataItem(_reader, dataSet.ProfileFactors.CombinedFactor))
-                End While
-                _reader.Close()
-                _conn.Close()
-                Return _items
+                Try
+                    Using _reader As IDataReader = _comm.ExecuteReader()
+                        Dim _items As New BindingList(Of DataItem)
+                        While _reader.Read
+                            ' Profile consumption uses the point's combined profile factor, not KWHFactor.
+                            _items.Add(ReadProfileDataItem(_reader, dataSet.ProfileFactors.CombinedFactor))
+                        End While
+                        _reader.Close()
+                        Return _items
+                    End Using
+                Finally
+                    _conn.Close()
+                End Try
             End With
         End Function
 
@@ -198,15 +206,19 @@ Namespace DataAccess.OleDb
                 _comm.CommandText = ApplyFilter(group, _comm, _sql)
                 _comm.CommandType = CommandType.Text
                 _conn.Open()
-                Dim _reader As IDataReader = _comm.ExecuteReader()
-                Dim _items As New BindingList(Of DataItem)
-                While _reader.Read
-                    ' Group loads use factor 1, so Consumption equals the raw TotalUnits.
-                    _items.Add(ReadProfileDataItem(_reader, 1))
-                End While
-                _reader.Close()
-                _conn.Close()
-                Return _items
+                Try
+                    Using _reader As IDataReader = _comm.ExecuteReader()
+                        Dim _items As New BindingList(Of DataItem)
+                        While _reader.Read
+                            ' Group loads use factor 1, so Consumption equals the raw TotalUnits.
+                            _items.Add(ReadProfileDataItem(_reader, 1))
+                        End While
+                        _reader.Close()
+                        Return _items
+                    End Using
+                Finally
+                    _conn.Close()
+                End Try
             End With
         End Function
 
@@ -236,10 +248,13 @@ Namespace DataAccess.OleDb
         Public Sub Add(ByVal items As BindingList(Of DataItem), ByVal table As DataItemTable) Implements IDataItemDAO.Add
             Dim _conn As IDbConnection = _dataClient.CreateConnection()
             _conn.Open()
-            For Each _item As DataItem In items
-                Me.Add(_conn, _item, table)
-            Next
-            _conn.Close()
+            Try
+                For Each _item As DataItem In items
+                    Me.Add(_conn, _item, table)
+                Next
+            Finally
+                _conn.Close()
+            End Try
         End Sub
 
         Private Sub Add(ByVal conn As IDbConnection, ByVal item As DataItem, ByVal table As DataItemTable)
