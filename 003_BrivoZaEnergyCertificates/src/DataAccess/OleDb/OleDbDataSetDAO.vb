@@ -68,8 +68,10 @@ Namespace DataAccess.OleDb
 
         Private Function LoadDataSets(ByVal conn As IDbConnection, ByVal comm As IDbCommand) As BindingList(Of DataSet)
             conn.Open()
-            Dim _reader As IDataReader = comm.ExecuteReader()
+            Dim _reader As IDataReader = Nothing
             Dim _sets As New BindingList(Of DataSet)
+            Try
+            _reader = comm.ExecuteReader()
             While _reader.Read
                 Dim _set As New DataSet
                 _set.Id = _reader.GetInt32(0)
@@ -87,8 +89,10 @@ Namespace DataAccess.OleDb
                 _set.AcceptChanges()
                 _sets.Add(_set)
             End While
-            _reader.Close()
-            conn.Close()
+            Finally
+                If _reader IsNot Nothing Then _reader.Close()
+                conn.Close()
+            End Try
             Return _sets
         End Function
 
@@ -115,6 +119,7 @@ Namespace DataAccess.OleDb
             ' placeholder comes last.
             If preserveId Then _dataClient.AddParameter(_comm, "Id", item.Id)
             _conn.Open()
+            Try
             _comm.ExecuteNonQuery()
             If Not preserveId Then
                 Dim _getIdComm As IDbCommand = _conn.CreateCommand()
@@ -124,7 +129,9 @@ Namespace DataAccess.OleDb
                 _getIdComm.CommandType = CommandType.Text
                 item.Id = CInt(_getIdComm.ExecuteScalar())
             End If
-            _conn.Close()
+            Finally
+                _conn.Close()
+            End Try
             ' Called after Id is assigned, so the accepted state includes the new key.
             item.AcceptChanges()
         End Sub
