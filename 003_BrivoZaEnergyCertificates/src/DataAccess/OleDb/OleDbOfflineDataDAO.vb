@@ -34,9 +34,13 @@ Namespace DataAccess.OleDb
             ' anything.
             dataClient.AddParameter(comm, "@TableName", settingName)
 
+            Dim id As Integer
             conn.Open()
-            Dim id As Integer = CInt(comm.ExecuteScalar())
-            conn.Close()
+            Try
+                id = CInt(comm.ExecuteScalar())
+            Finally
+                conn.Close()
+            End Try
 
             Return id
         End Function
