@@ -55,15 +55,19 @@ Namespace DataAccess.OleDb
         ''' </summary>
         Private Shared Function LoadOfflineSavedAssessors(ByVal conn As IDbConnection, ByVal comm As IDbCommand) As BindingList(Of BusinessObjects.SavedAssessor)
             conn.Open()
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             Dim savedAssessors As New BindingList(Of BusinessObjects.SavedAssessor)
-            Do While reader.Read()
-                savedAssessors.Add(ReadSavedAssessor(reader))
-            Loop
-
-            reader.Close()
-            conn.Close()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    Do While reader.Read()
+                        savedAssessors.Add(ReadSavedAssessor(reader))
+                    Loop
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return savedAssessors
         End Function
@@ -118,8 +122,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Id", item.Id)
 
             conn.Open()
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -149,18 +156,20 @@ Namespace DataAccess.OleDb
             AddAllParameters(item, comm)
 
             conn.Open()
-            comm.ExecuteNonQuery()
+            Try
+                comm.ExecuteNonQuery()
 
-            If Not preserveId Then
-                Dim comm2 As IDbCommand = conn.CreateCommand()
-                ' @@IDENTITY is scoped to the connection, so this must run on the same open
-                ' connection as the insert.
-                comm2.CommandText = "SELECT @@IDENTITY"
-                comm2.CommandType = CommandType.Text
-                item.Id = CInt(comm2.ExecuteScalar())
-            End If
-
-            conn.Close()
+                If Not preserveId Then
+                    Dim comm2 As IDbCommand = conn.CreateCommand()
+                    ' @@IDENTITY is scoped to the connection, so this must run on the same open
+                    ' connection as the insert.
+                    comm2.CommandText = "SELECT @@IDENTITY"
+                    comm2.CommandType = CommandType.Text
+                    item.Id = CInt(comm2.ExecuteScalar())
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
