@@ -51,16 +51,20 @@ Namespace DataAccess.OleDb
                 _dataClient.AddParameter(comm, "@GroupId", group.Id)
             End If
 
-            conn.Open()
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             Dim sites As New BindingList(Of Site)
-            Do While reader.Read()
-                sites.Add(ReadSite(reader))
-            Loop
-
-            reader.Close()
-            conn.Close()
+            conn.Open()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    Do While reader.Read()
+                        sites.Add(ReadSite(reader))
+                    Loop
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return sites
         End Function
@@ -101,8 +105,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Id", item.Id)
 
             conn.Open()
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -135,18 +142,20 @@ Namespace DataAccess.OleDb
             End If
 
             conn.Open()
-            comm.ExecuteNonQuery()
+            Try
+                comm.ExecuteNonQuery()
 
-            If Not preserveId Then
-                Dim comm2 As IDbCommand = conn.CreateCommand()
-                ' @@IDENTITY is scoped to the connection, so this must run on the same open
-                ' connection as the insert, before it closes.
-                comm2.CommandText = "SELECT @@IDENTITY"
-                comm2.CommandType = CommandType.Text
-                item.Id = CInt(comm2.ExecuteScalar())
-            End If
-
-            conn.Close()
+                If Not preserveId Then
+                    Dim comm2 As IDbCommand = conn.CreateCommand()
+                    ' @@IDENTITY is scoped to the connection, so this must run on the same open
+                    ' connection as the insert, before it closes.
+                    comm2.CommandText = "SELECT @@IDENTITY"
+                    comm2.CommandType = CommandType.Text
+                    item.Id = CInt(comm2.ExecuteScalar())
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -163,8 +172,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Id", id)
 
             conn.Open()
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
         End Sub
 
         ''' <summary>
@@ -187,9 +199,13 @@ Namespace DataAccess.OleDb
             comm.CommandText = "SELECT COUNT(Id) FROM [Contacts] WHERE [Contacts].[Id] IN (SELECT [Contacts_Id] FROM [Buildings] INNER JOIN [Certificates] ON [Buildings].[Id]=[Certificates].[Building_Id])"
             comm.CommandType = CommandType.Text
 
+            Dim siteCount As Integer
             conn.Open()
-            Dim siteCount As Integer = CInt(comm.ExecuteScalar())
-            conn.Close()
+            Try
+                siteCount = CInt(comm.ExecuteScalar())
+            Finally
+                conn.Close()
+            End Try
 
             Return siteCount
         End Function
