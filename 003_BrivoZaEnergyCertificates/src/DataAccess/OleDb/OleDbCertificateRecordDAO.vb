@@ -55,18 +55,23 @@ Namespace DataAccess.OleDb
             comm.CommandText = commText
             comm.CommandType = CommandType.Text
 
-            conn.Open()
-
-            ' Returns Nothing when no certificate has this Id. If several rows did, only the first
-            ' would be read.
-            Dim reader As IDataReader = comm.ExecuteReader()
             Dim result As CertificateRecord = Nothing 'The certificate we're after
-            'Probably only going to have one result.
-            If reader.Read() Then
-                result = ReadCertificateRecord(reader)
-            End If
-            reader.Close()
-            conn.Close()
+            conn.Open()
+            Try
+                ' Returns Nothing when no certificate has this Id. If several rows did, only the first
+                ' would be read.
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    'Probably only going to have one result.
+                    If reader.Read() Then
+                        result = ReadCertificateRecord(reader)
+                    End If
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
             Return (result)
         End Function
 
@@ -207,20 +212,23 @@ Namespace DataAccess.OleDb
         ''' </summary>
         Private Function LoadCertificateRecords(ByVal conn As IDbConnection, ByVal comm As IDbCommand) As BindingList(Of CertificateRecord)
 
-            conn.Open()
-
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             Dim certificateRecords As BindingList(Of CertificateRecord) = New BindingList(Of CertificateRecord)
 
-            Dim certificateRecord As CertificateRecord
-            While reader.Read()
-                certificateRecord = ReadCertificateRecord(reader)
-                certificateRecords.Add(certificateRecord)
-            End While
-
-            reader.Close()
-            conn.Close()
+            conn.Open()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    Dim certificateRecord As CertificateRecord
+                    While reader.Read()
+                        certificateRecord = ReadCertificateRecord(reader)
+                        certificateRecords.Add(certificateRecord)
+                    End While
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return certificateRecords
 
@@ -277,9 +285,11 @@ Namespace DataAccess.OleDb
             _databaseClient.AddParameter(comm, "@Id", item.Id)
 
             conn.Open()
-
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             ' Reached only if the update did not throw.
             item.AcceptChanges()
@@ -327,23 +337,24 @@ Namespace DataAccess.OleDb
             AddAllParameters(item, comm)
 
             conn.Open()
+            Try
+                comm.ExecuteNonQuery()
 
-            comm.ExecuteNonQuery()
+                If Not preserveId Then
+                    'Problem! We need to get the identity of the inserted row.
+                    Dim comm2 As IDbCommand = conn.CreateCommand
+                    ' @@IDENTITY is scoped to the connection, so it is read on this same open
+                    ' connection before Close.
+                    comm2.CommandText = "SELECT @@IDENTITY"
+                    comm2.CommandType = CommandType.Text
 
-            If Not preserveId Then
-                'Problem! We need to get the identity of the inserted row.
-                Dim comm2 As IDbCommand = conn.CreateCommand
-                ' @@IDENTITY is scoped to the connection, so it is read on this same open
-                ' connection before Close.
-                comm2.CommandText = "SELECT @@IDENTITY"
-                comm2.CommandType = CommandType.Text
+                    Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
+                    item.Id = result
 
-                Dim result As Integer = CType(comm2.ExecuteScalar, Integer)
-                item.Id = result
-
-            End If
-
-            conn.Close()
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
@@ -367,9 +378,11 @@ Namespace DataAccess.OleDb
             _databaseClient.AddParameter(comm, "@Id", id)
 
             conn.Open()
-
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
         End Sub
 
