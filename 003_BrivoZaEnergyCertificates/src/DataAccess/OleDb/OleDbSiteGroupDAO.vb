@@ -26,25 +26,28 @@ Namespace DataAccess.OleDb
 
             _dataClient.AddParameter(comm, "@Lookup_Id", groupId)
 
-            conn.Open()
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             ' Stays Nothing when no row matches, so callers must handle a missing group.
             Dim siteGroupLoaded As SiteGroup = Nothing
-
-            ' If several rows matched, the last one read would win.
-            While reader.Read()
-                siteGroupLoaded = New SiteGroup
-                siteGroupLoaded.Id = reader.GetInt32(0)
-                siteGroupLoaded.Name = ReadString(reader, 1)
-                ' Code is optional; a NULL leaves the group's default code.
-                If Not reader.IsDBNull(2) Then
-                    siteGroupLoaded.Code = reader.GetInt32(2)
-                End If
-            End While
-
-            reader.Close()
-            conn.Close()
+            conn.Open()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    ' If several rows matched, the last one read would win.
+                    While reader.Read()
+                        siteGroupLoaded = New SiteGroup
+                        siteGroupLoaded.Id = reader.GetInt32(0)
+                        siteGroupLoaded.Name = ReadString(reader, 1)
+                        ' Code is optional; a NULL leaves the group's default code.
+                        If Not reader.IsDBNull(2) Then
+                            siteGroupLoaded.Code = reader.GetInt32(2)
+                        End If
+                    End While
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return siteGroupLoaded
         End Function
@@ -55,24 +58,28 @@ Namespace DataAccess.OleDb
             comm.CommandText = "SELECT [Lookup_Id],[Lookup_Name],[Lookup_Code] FROM [Lookup] WHERE [Lookup_Group]='6' ORDER BY [Lookup_Name]"
             comm.CommandType = CommandType.Text
 
-            conn.Open()
-            Dim reader As IDataReader = comm.ExecuteReader()
-
             ' Special groups always come first, followed by the stored groups in name order.
             Dim siteGroups As BindingList(Of SiteGroup) = SiteGroup.GetSpecialGroups()
-            While reader.Read()
-                Dim group As New SiteGroup
-                group.Id = reader.GetInt32(0)
-                group.Name = ReadString(reader, 1)
-                If Not reader.IsDBNull(2) Then
-                    group.Code = reader.GetInt32(2)
-                End If
+            conn.Open()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    While reader.Read()
+                        Dim group As New SiteGroup
+                        group.Id = reader.GetInt32(0)
+                        group.Name = ReadString(reader, 1)
+                        If Not reader.IsDBNull(2) Then
+                            group.Code = reader.GetInt32(2)
+                        End If
 
-                siteGroups.Add(group)
-            End While
-
-            reader.Close()
-            conn.Close()
+                        siteGroups.Add(group)
+                    End While
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return siteGroups
         End Function
