@@ -34,22 +34,26 @@ Namespace DataAccess.OleDb
             comm.CommandType = CommandType.Text
 
             conn.Open()
-            Dim reader As IDataReader = comm.ExecuteReader()
+            Try
+                Dim reader As IDataReader = comm.ExecuteReader()
+                Try
+                    While reader.Read()
+                        Dim utility As New Utility()
+                        utility.IsCustomUtility = True
+                        utility.Name = ReadString(reader, 0)
+                        utility.Units = ReadString(reader, 1)
+                        ' Energy is read without a null check, so a NULL in that column throws.
+                        utility.IsEnergyUtility = reader.GetBoolean(2)
 
-            While reader.Read()
-                Dim utility As New Utility()
-                utility.IsCustomUtility = True
-                utility.Name = ReadString(reader, 0)
-                utility.Units = ReadString(reader, 1)
-                ' Energy is read without a null check, so a NULL in that column throws.
-                utility.IsEnergyUtility = reader.GetBoolean(2)
-
-                utility.AcceptChanges()
-                utilities.Add(utility)
-            End While
-
-            reader.Close()
-            conn.Close()
+                        utility.AcceptChanges()
+                        utilities.Add(utility)
+                    End While
+                Finally
+                    reader.Close()
+                End Try
+            Finally
+                conn.Close()
+            End Try
 
             Return utilities
         End Function
@@ -72,8 +76,11 @@ Namespace DataAccess.OleDb
             _dataClient.AddParameter(comm, "@Energy", item.IsEnergyUtility)
 
             conn.Open()
-            comm.ExecuteNonQuery()
-            conn.Close()
+            Try
+                comm.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
             item.AcceptChanges()
         End Sub
