@@ -99,17 +99,18 @@ Namespace DataAccess.OleDb
 
             ' Opens its own connection rather than borrowing one from a caller.
             Dim conn As OleDbConnection = CType(CreateConnection(), OleDbConnection)
-            conn.Open()
-
-            Dim schema As DataTable = conn.GetOleDbSchemaTable(schemaGuid, restrictions)
             ' Defaults to False, so an empty schema table means no match.
             Dim result As Boolean
+            conn.Open()
+            Try
+                Dim schema As DataTable = conn.GetOleDbSchemaTable(schemaGuid, restrictions)
 
-            If schema.Rows.Count <> 0 Then
-                result = True
-            End If
-
-            conn.Close()
+                If schema.Rows.Count <> 0 Then
+                    result = True
+                End If
+            Finally
+                conn.Close()
+            End Try
 
             Return (result)
         End Function
