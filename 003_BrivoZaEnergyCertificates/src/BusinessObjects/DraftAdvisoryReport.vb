@@ -134,7 +134,7 @@ Public Class DraftAdvisoryReport
     Private Function OutputAddressLine(ByVal markup As StringBuilder, ByVal lineIndex As Integer, ByVal lineText As String) As Integer
         Dim finalLineToOutput As Integer
         If Not String.IsNullOrEmpty(lineText) Then
-            markup.Replace("[ADDRESS_" & lineIndex & "]", lineText)
+            markup.Replace("[ADDRESS_" & lineIndex & "]", lineText.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}").Replace("/", "\/"))
             finalLineToOutput = lineIndex + 1
         Else
             finalLineToOutput = lineIndex
