@@ -92,4 +92,12 @@ Public Class ImportExportTests
         Assert.False(record.RequiresSave(imported.LoadCertificate(_dao)))
     End Sub
 
+    <Fact>
+    Public Sub ALodgementFileWhoseMainHeatingFuelHasNoConsumptionStillLoads()
+        Dim changed As String = Path.GetTempFileName()
+        File.WriteAllText(changed, File.ReadAllText(Sample("Lodgement-cepc.xml")).Replace("<Main-Heating-Fuel>Natural Gas<", "<Main-Heating-Fuel>Oil<"))
+        Dim data As CertificateData = New FileImporter().CreateCertificateRecord(changed).LoadCertificate(_dao)
+        Assert.Null(data.HeatingFuel)
+    End Sub
+
 End Class

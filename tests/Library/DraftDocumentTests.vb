@@ -23,6 +23,19 @@ Public Class DraftDocumentTests
     End Sub
 
     <Fact>
+    Public Sub AnAddressWithMarkupCharactersPrintsAsTyped()
+        Dim certificate = StandInCip.OfficeCertificate()
+        certificate.Site.Address1 = "Unit {3}\B, Yard//2"
+        Dim table As New DraftTechnicalTable() With {.Certificate = certificate}
+        table.Generate("0000-0000-0000-0000-0001")
+
+        Dim text As String = SavedPdfText(table, True)
+
+        Assert.Contains("Unit {3}\B, Yard//2", text)
+        Assert.Contains("Operational rating: 97 D", text)
+    End Sub
+
+    <Fact>
     Public Sub DraftAdvisoryReportKeepsMultiLineTextAndChosenBlocksUnderTheWatermark()
         Dim report As New AdvisoryReportData()
         report.Site.Name = "Riverside House"
