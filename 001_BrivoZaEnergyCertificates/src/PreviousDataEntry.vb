@@ -54,4 +54,11 @@ Public Class PreviousDataEntry
         End If
     End Function
 
+    Private Sub chkValidEPC_CheckedChanged(sender As Object, e As EventArgs) Handles chkValidEPC.CheckedChanged
+        ' Mono passes the item's change to the controls only during an edit, so HasEPC is written and
+        ' the asset rating and asset-only boxes are enabled or disabled here.
+        chkValidEPC.DataBindings.Item("Checked").WriteValue()
+        bsPreviousData.ResetBindings(False)
+    End Sub
+
 End Class

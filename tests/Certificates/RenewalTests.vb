@@ -42,13 +42,15 @@ Public Class RenewalTests
     <Fact>
     Public Sub AnAssetRatingOutOfRangeKeepsThePreviousDataScreenFromPassing()
         Dim certificate As CertificateData = StandInCip.OfficeCertificate()
-        certificate.PreviousData.HasEPC = True
-        certificate.PreviousData.AssetRating = 1000
         ' A date the pickers can show, as the entry form's KeepUnsetDates keeps one.
         certificate.NominatedDate = Today
         Using form As New System.Windows.Forms.Form(), screen As New PreviousDataEntry() With {.Certificate = certificate}
             form.Controls.Add(screen)
             form.Show()
+            DirectCast(screen.Controls.Find("chkValidEPC", True).Single(), System.Windows.Forms.CheckBox).Checked = True
+            Dim assetRating As System.Windows.Forms.Control = screen.Controls.Find("txtAssetRating", True).Single()
+            Assert.True(assetRating.Enabled)
+            assetRating.Text = "1000"
             Assert.Equal(ValidationState.Failure, screen.PerformValidation(False, False))
         End Using
     End Sub
