@@ -3,7 +3,7 @@ Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.BusinessObjects.AdvisoryReports
 Imports BrivoZa.EnergyCertificates.BusinessObjects.CentralInformationPoint
 
-''' <summary>J25–J28: the advisory report entry form, its screens and what it stores, previews and generates.</summary>
+''' <summary>The advisory report entry form, its screens and what it stores, previews and generates.</summary>
 <Collection("Windows Forms")>
 Public Class AdvisoryReportTests
 

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports BrivoZa.EnergyCertificates.BusinessObjects.CentralInformationPoint
 
-''' <summary>J25–J26: the question controls of an advisory report section, shown on a form as the entry form shows them.</summary>
+''' <summary>The question controls of an advisory report section, shown on a form as the entry form shows them.</summary>
 <Collection("Windows Forms")>
 Public Class QuestionControlTests
 

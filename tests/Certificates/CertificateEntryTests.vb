@@ -7,7 +7,7 @@ Imports BrivoZa.EnergyCertificates.DataAccess
 Imports BrivoZa.EnergyCertificates.UI
 
 ''' <summary>
-''' J13, J14, J15, J19, J21 and J17 on a private copy of the stand-in database that the program uses as its
+''' Certificate entry on a private copy of the stand-in database that the program uses as its
 ''' own: the entry form and its screens, the list form, the meter-data dialog and the preview, driven as the
 ''' user drives them.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports BrivoZa.EnergyCertificates.BusinessObjects
 Imports BrivoZa.EnergyCertificates.BusinessObjects.DECs
 Imports BrivoZa.EnergyCertificates.DataAccess
 
-''' <summary>J22 import and J23 export, through the classes ImportManager and CertificateListForm use.</summary>
+''' <summary>Import and export of certificates, through the classes ImportManager and CertificateListForm use.</summary>
 Public Class ImportExportTests
 
     Private ReadOnly _dao As New CentralInformationPointXmlDAO(StandInCip.CipFile)

@@ -4,7 +4,7 @@ Imports BrivoZa.EnergyCertificates.BusinessObjects.DECs
 Imports BrivoZa.EnergyCertificates.DataAccess
 Imports BrivoZa.EnergyCertificates.UI
 
-''' <summary>J11 carried forward and J13's previous certificates: what CertificateListForm and PreviousCertificateControl put in a new year's certificate.</summary>
+''' <summary>A certificate carried forward and its previous certificates: what CertificateListForm and PreviousCertificateControl put in a new year's certificate.</summary>
 <Collection("Windows Forms")>
 Public Class RenewalTests
 

@@ -3,7 +3,7 @@ Imports System.Xml
 Imports BrivoZa.EnergyCertificates.BusinessObjects.AdvisoryReports
 Imports BrivoZa.EnergyCertificates.BusinessObjects.Assessors
 
-''' <summary>J30, J29 and J24 through 001's StromaServices, and J18/J28 from behind the trial check, against the stand-ins.</summary>
+''' <summary>Lodgement, the scheme configuration and the address look-up through 001's StromaServices, and generating verified files from behind the trial check, against the stand-ins.</summary>
 <Collection("Stroma stand-in")>
 Public Class LodgementTests
 

@@ -6,7 +6,7 @@ Imports BrivoZa.EnergyCertificates.BusinessObjects.Reports
 Imports BrivoZa.EnergyCertificates.DataAccess
 
 ''' <summary>
-''' J8–J10 and J31–J36: the site and building windows, the summary reports and the offline database, on a
+''' The site and building windows, the summary reports and the offline database, on a
 ''' private copy of the stand-in database made the program's database.
 ''' </summary>
 <Collection("Windows Forms")>

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports BrivoZa.EnergyCertificates
 
-''' <summary>J1, J4 and J5: the dialogs without a control box keep their buttons inside the window when shown.</summary>
+''' <summary>The dialogs without a control box keep their buttons inside the window when shown.</summary>
 <Collection("Windows Forms")>
 Public Class DialogLayoutTests
 
