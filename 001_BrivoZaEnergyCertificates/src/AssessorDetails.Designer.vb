@@ -303,7 +303,7 @@ Partial Class AssessorDetails
         Me.pnlInsurance.Controls.Add(Me.TextBox5)
         Me.pnlInsurance.Controls.Add(Me.txtInsurerName)
         Me.pnlInsurance.Controls.Add(Me.TextBox2)
-        Me.pnlInsurance.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsAssessor, "HasProfessionalIndemnityInsurance", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.pnlInsurance.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsAssessor, "HasProfessionalIndemnityInsurance", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.pnlInsurance.Location = New System.Drawing.Point(7, 343)
         Me.pnlInsurance.Name = "pnlInsurance"
         Me.pnlInsurance.Size = New System.Drawing.Size(410, 135)

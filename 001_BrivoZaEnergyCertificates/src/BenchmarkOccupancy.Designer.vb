@@ -70,7 +70,7 @@ Partial Class BenchmarkOccupancy
         'txtHours
         '
         Me.txtHours.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.bsBenchmark, "Occupancy", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing, "N0"))
-        Me.txtHours.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsBenchmark, "CanEnterTotalHours", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.txtHours.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsBenchmark, "CanEnterTotalHours", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.txtHours.Enabled = False
         Me.txtHours.Location = New System.Drawing.Point(175, 48)
         Me.txtHours.Name = "txtHours"

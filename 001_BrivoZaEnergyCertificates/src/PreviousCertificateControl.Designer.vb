@@ -91,7 +91,7 @@ Partial Class PreviousCertificateControl
         'lblHeading
         '
         Me.lblHeading.AutoSize = True
-        Me.lblHeading.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblHeading.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblHeading.Location = New System.Drawing.Point(6, 56)
         Me.lblHeading.Name = "lblHeading"
         Me.lblHeading.Size = New System.Drawing.Size(185, 13)
@@ -105,7 +105,7 @@ Partial Class PreviousCertificateControl
         'lblLZCSavings
         '
         Me.lblLZCSavings.AutoSize = True
-        Me.lblLZCSavings.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblLZCSavings.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblLZCSavings.Location = New System.Drawing.Point(6, 135)
         Me.lblLZCSavings.Name = "lblLZCSavings"
         Me.lblLZCSavings.Size = New System.Drawing.Size(99, 13)
@@ -115,7 +115,7 @@ Partial Class PreviousCertificateControl
         'lblHeating
         '
         Me.lblHeating.AutoSize = True
-        Me.lblHeating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblHeating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblHeating.Location = New System.Drawing.Point(6, 109)
         Me.lblHeating.Name = "lblHeating"
         Me.lblHeating.Size = New System.Drawing.Size(47, 13)
@@ -125,7 +125,7 @@ Partial Class PreviousCertificateControl
         'lblTotalElectrical
         '
         Me.lblTotalElectrical.AutoSize = True
-        Me.lblTotalElectrical.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblTotalElectrical.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblTotalElectrical.Location = New System.Drawing.Point(6, 83)
         Me.lblTotalElectrical.Name = "lblTotalElectrical"
         Me.lblTotalElectrical.Size = New System.Drawing.Size(53, 13)
@@ -175,7 +175,7 @@ Partial Class PreviousCertificateControl
         'lblPreviousOR
         '
         Me.lblPreviousOR.AutoSize = True
-        Me.lblPreviousOR.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblPreviousOR.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblPreviousOR.Location = New System.Drawing.Point(27, 22)
         Me.lblPreviousOR.Name = "lblPreviousOR"
         Me.lblPreviousOR.Size = New System.Drawing.Size(70, 13)
@@ -185,7 +185,7 @@ Partial Class PreviousCertificateControl
         'lblNominatedDate
         '
         Me.lblNominatedDate.AutoSize = True
-        Me.lblNominatedDate.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblNominatedDate.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousCertificate1, "HasCertificate", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblNominatedDate.Location = New System.Drawing.Point(226, 22)
         Me.lblNominatedDate.Name = "lblNominatedDate"
         Me.lblNominatedDate.Size = New System.Drawing.Size(33, 13)

@@ -55,7 +55,7 @@ Partial Class PreviousDataEntry
         'chkAssetOnly
         '
         Me.chkAssetOnly.AutoSize = True
-        Me.chkAssetOnly.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.chkAssetOnly.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.chkAssetOnly.Location = New System.Drawing.Point(230, 46)
         Me.chkAssetOnly.Name = "chkAssetOnly"
         Me.chkAssetOnly.Size = New System.Drawing.Size(156, 17)
@@ -81,7 +81,7 @@ Partial Class PreviousDataEntry
         'txtAssetRating
         '
         Me.txtAssetRating.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.bsPreviousData, "AssetRating", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged, Nothing, "N0"))
-        Me.txtAssetRating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.txtAssetRating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.txtAssetRating.Location = New System.Drawing.Point(101, 44)
         Me.txtAssetRating.Name = "txtAssetRating"
         Me.txtAssetRating.Size = New System.Drawing.Size(82, 20)
@@ -90,7 +90,7 @@ Partial Class PreviousDataEntry
         'lblAssetRating
         '
         Me.lblAssetRating.AutoSize = True
-        Me.lblAssetRating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.lblAssetRating.DataBindings.Add(New System.Windows.Forms.Binding("Enabled", Me.bsPreviousData, "HasEPC", True, System.Windows.Forms.DataSourceUpdateMode.Never))
         Me.lblAssetRating.Location = New System.Drawing.Point(6, 47)
         Me.lblAssetRating.Name = "lblAssetRating"
         Me.lblAssetRating.Size = New System.Drawing.Size(70, 13)
