@@ -228,4 +228,11 @@ Public Class AssessorDetails
         ' is shown here.
         Me.bsAssessor.ResetBindings(False)
     End Sub
+
+    Private Sub chkHasInsurance_CheckedChanged(sender As Object, e As EventArgs) Handles chkHasInsurance.CheckedChanged
+        ' As for the accrediting body, the insurance fields are enabled or disabled here once the
+        ' tick is written.
+        Me.chkHasInsurance.DataBindings.Item("Checked").WriteValue()
+        Me.bsAssessor.ResetBindings(False)
+    End Sub
 End Class

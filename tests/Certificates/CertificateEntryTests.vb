@@ -133,6 +133,20 @@ Public Class CertificateEntryTests
     End Sub
 
     <Fact>
+    Public Sub TickingProfessionalIndemnityInsuranceEnablesItsFields()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        certificate.Assessor.PolicyEffectiveDate = Today
+        certificate.Assessor.PolicyExpiryDate = Today
+        Using form As New Form(), assessor As New AssessorDetails() With {.Certificate = certificate}
+            form.Controls.Add(assessor)
+            assessor.UpdateBindings()
+            form.Show()
+            DirectCast(assessor.Controls.Find("chkHasInsurance", True).Single(), CheckBox).Checked = True
+            Assert.True(assessor.Controls.Find("pnlInsurance", True).Single().Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConsumptionDataShowsTheImportedPeriodOnceGetDataCloses()
         Dim certificate As CertificateData = StandInCip.OfficeCertificate()
         certificate.HeatingFuel.PeriodEnd = #12/30/2025#
