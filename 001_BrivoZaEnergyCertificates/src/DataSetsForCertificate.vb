@@ -69,8 +69,8 @@ Public Class DataSetsForCertificate
     End Sub
 
     Private Sub UpdateRow(ByVal importData As ImportedData, ByVal targetRow As DataRow)
-        ' A row counts as included only while it has at least one data item, so clearing the items
-        ' in RemoveConsumptions also clears Included.
+        ' A row counts as included only while it has at least one data item, so the empty copy
+        ' that RemoveConsumptions puts in the row also clears Included.
         Dim included As Boolean = importData.DataItems.Count > 0
         Dim consumption As Double = 0
         For Each item As DataItem In importData.DataItems
@@ -150,7 +150,6 @@ Public Class DataSetsForCertificate
         Dim dataSetItem As DataSet = importData.DataSet
         importData = New ImportedData
         importData.DataSet = dataSetItem
-        importData.DataItems.Clear()
         UpdateRow(importData, row)
         UpdateAddUpdateButton()
     End Sub
