@@ -47,6 +47,13 @@ Public Class StromaConfiguration
             .IsEnabled = My.Settings.StromaIsEnabled
             .Username = My.Settings.StromaUsername
             .Password = My.Settings.StromaPassword
+            ' Save keeps the password encrypted for this user; one saved as plain text before that
+            ' stays as it was read.
+            Try
+                .Password = Text.Encoding.UTF8.GetString(Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(.Password), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+            Catch ex As FormatException
+            Catch ex As Security.Cryptography.CryptographicException
+            End Try
         End With
         Return result
     End Function
@@ -57,7 +64,7 @@ Public Class StromaConfiguration
         My.Settings.StromaIsConfigured = True
         My.Settings.StromaIsEnabled = Me.IsEnabled
         My.Settings.StromaUsername = Me.Username
-        My.Settings.StromaPassword = Me.Password
+        My.Settings.StromaPassword = Convert.ToBase64String(Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(Me.Password), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
         My.Settings.Save()
         _isConfigured = True
     End Sub

@@ -43,6 +43,7 @@ Public Class LodgementTests
         Dim document As New XmlDocument()
         document.Load(writer.LodgementFile)
         Configure("lodge-2024")
+        Assert.DoesNotContain("lodge-2024", CStr(ProgramSettings.Settings()("StromaPassword")))
         Assert.True(New StromaServices().LodgeFile(document).Success)
         Dim again As LodgementResult = New StromaServices().LodgeFile(document)
         Assert.False(again.Success)
