@@ -51,6 +51,13 @@ Public Class LodgementTests
     End Sub
 
     <Fact>
+    Public Sub AnOutputFolderThatCantBeWrittenGivesTheGeneratorsMessage()
+        Dim writer As New VerifiedCertificateWriter() With {.Certificate = Certificate(Register.EnglandAndWales), .OutputPath = Path.Combine(NewFolder(), "missing")}
+        writer.Generate()
+        Assert.NotEmpty(writer.ErrorMessage)
+    End Sub
+
+    <Fact>
     Public Sub AJointNorthernIrelandFileGivesBothReferenceNumbers()
         Dim report As New AdvisoryReportData() With {.InspectionDate = #1/15/2026#}
         report.Site.Name = "Civic Offices"
