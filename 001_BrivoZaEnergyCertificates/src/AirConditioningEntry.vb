@@ -106,10 +106,10 @@ Public Class AirConditioningEntry
             Me.lblEstimatedOutputNote.Enabled = (.IsTotalOutputKnown = YesNoAnswer.No)
             Me.cmbEstimatedOutput.Enabled = (.IsTotalOutputKnown = YesNoAnswer.No)
 
-            ' The inspection question opens once an output is known or an estimated band has been
-            ' chosen.
-            Me.lblHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered)
-            Me.cmbHasReportBeenCommissioned.Enabled = (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered)
+            ' The inspection question opens, for a building with air conditioning, once an output is
+            ' known or an estimated band has been chosen.
+            Me.lblHasReportBeenCommissioned.Enabled = (.HasAirConditioning = YesNoAnswer.Yes And (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered))
+            Me.cmbHasReportBeenCommissioned.Enabled = (.HasAirConditioning = YesNoAnswer.Yes And (.IsTotalOutputKnown = YesNoAnswer.Yes Or .EstimatedOutput <> EstimatedOutputAnswer.Unanswered))
 
         End With
 

@@ -147,6 +147,23 @@ Public Class CertificateEntryTests
     End Sub
 
     <Fact>
+    Public Sub AnsweringNoToAirConditioningClosesTheInspectionQuestion()
+        Dim certificate As CertificateData = StandInCip.OfficeCertificate()
+        With certificate.AirConditioningInspection
+            .HasAirConditioning = YesNoAnswer.Yes
+            .IsTotalOutputKnown = YesNoAnswer.No
+            .EstimatedOutput = EstimatedOutputAnswer.Between12And250kW
+        End With
+        Using form As New Form(), screen As New AirConditioningEntry() With {.Certificate = certificate}
+            form.Controls.Add(screen)
+            form.Show()
+            screen.UpdateBindings()
+            DirectCast(screen.Controls.Find("cmbHasAirCon", True).Single(), ComboBox).SelectedIndex = 1
+            Assert.False(screen.Controls.Find("cmbHasReportBeenCommissioned", True).Single().Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConsumptionDataShowsTheImportedPeriodOnceGetDataCloses()
         Dim certificate As CertificateData = StandInCip.OfficeCertificate()
         certificate.HeatingFuel.PeriodEnd = #12/30/2025#
