@@ -33,9 +33,9 @@ Public Class FileExporter
         AddStringNode(recordDataNode, "RRN", record.ReportReferenceNumber)
         AddStringNode(recordDataNode, "OperationalGrade", record.OperationalRatingGrade)
         AddStringNode(recordDataNode, "OperationalRating", record.OperationalRating.ToString())
-        ' Written in the current culture's short date format. FileImporter reads it back with
-        ' Date.Parse under the current culture.
-        AddStringNode(recordDataNode, "NominatedDate", record.NominatedDate.ToShortDateString())
+        ' Written as yyyy-MM-dd, which FileImporter's Date.Parse reads the same under any
+        ' machine's date format.
+        AddStringNode(recordDataNode, "NominatedDate", record.NominatedDate.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture))
     End Sub
 
     Private Shared Sub AddStringNode(ByVal parentNode As XmlNode, ByVal elementName As String, ByVal value As String)

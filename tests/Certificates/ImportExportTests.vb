@@ -84,9 +84,17 @@ Public Class ImportExportTests
         record.SaveCertificate(StandInCip.OfficeCertificate())
         record.SaveCertificate(record.LoadCertificate(_dao))
         Dim file As String = Path.GetTempFileName()
-        Call New FileExporter().ExportCertificateRecord(record, file)
-
-        Dim imported As CertificateRecord = New FileImporter().CreateCertificateRecord(file)
+        Dim imported As CertificateRecord
+        Dim machineCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            ' Exported on a machine that writes dates day first and imported on one that reads them month first.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            Call New FileExporter().ExportCertificateRecord(record, file)
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            imported = New FileImporter().CreateCertificateRecord(file)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = machineCulture
+        End Try
 
         Assert.Equal({"Completed", "97", "D", "2026-01-31"}, {imported.Status.ToString(), imported.OperationalRating.ToString(), imported.OperationalRatingGrade, imported.NominatedDate.ToString("yyyy-MM-dd")})
         Assert.False(record.RequiresSave(imported.LoadCertificate(_dao)))
